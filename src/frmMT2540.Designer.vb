@@ -1,0 +1,52 @@
+Partial Class frmMT2540
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents CntFP As cntFkeyPanel.cntFkeyPanel
+    Friend WithEvents CntHP As cntHaedPanel.cntHeadPanel
+    Friend WithEvents pnlKey As System.Windows.Forms.Panel
+    Friend WithEvents lblTantoNM As System.Windows.Forms.Label
+    Friend WithEvents lblTantoCD As System.Windows.Forms.Label
+    Friend WithEvents txtTanto As NnsTextBox.NnsTextBox
+    Friend WithEvents pnlTAIL As System.Windows.Forms.Panel
+    Friend WithEvents cboTanto As System.Windows.Forms.ComboBox
+    Friend WithEvents lblPrinter As System.Windows.Forms.Label
+    Friend WithEvents lblPrnTitle As System.Windows.Forms.Label
+    Friend WithEvents lbl出力基準 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents rbn_投入日 As System.Windows.Forms.RadioButton
+    Friend WithEvents rbn_指定日 As System.Windows.Forms.RadioButton
+    Friend WithEvents txt投入期間_T As NnsTextBox.NnsTextBox
+    Friend WithEvents txt投入期間_F As NnsTextBox.NnsTextBox
+    Friend WithEvents lbl投入期間 As System.Windows.Forms.Label
+    Friend WithEvents txt開始週 As NnsTextBox.NnsTextBox
+    Friend WithEvents lbl開始週 As System.Windows.Forms.Label
+    Friend WithEvents txt指定日 As NnsTextBox.NnsTextBox
+    Friend WithEvents lbl指定日 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents lbl店舗 As System.Windows.Forms.Label
+    Public WithEvents btn選択_店舗 As System.Windows.Forms.Button
+    Friend WithEvents lbl選択件数_店舗 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents lbl選択件数_クラス As System.Windows.Forms.Label
+    Public WithEvents btn選択_クラス As System.Windows.Forms.Button
+    Friend WithEvents lblクラス As System.Windows.Forms.Label
+    Friend WithEvents lbl選択件数_仕入先 As System.Windows.Forms.Label
+    Public WithEvents btn選択_仕入先 As System.Windows.Forms.Button
+    Friend WithEvents lbl仕入先 As System.Windows.Forms.Label
+    Friend WithEvents lbl選択件数_メーカー As System.Windows.Forms.Label
+    Public WithEvents btn選択_メーカー As System.Windows.Forms.Button
+    Friend WithEvents lblメーカー As System.Windows.Forms.Label
+    Friend WithEvents lbl選択件数_品番 As System.Windows.Forms.Label
+    Public WithEvents btn選択_品番 As System.Windows.Forms.Button
+    Friend WithEvents lbl品番 As System.Windows.Forms.Label
+    Friend WithEvents lbl選択件数_部門 As System.Windows.Forms.Label
+    Public WithEvents btn選択_部門 As System.Windows.Forms.Button
+    Friend WithEvents lbl部門 As System.Windows.Forms.Label
+    Friend WithEvents lbl選択件数_シーズン As System.Windows.Forms.Label
+    Public WithEvents btn選択_シーズン As System.Windows.Forms.Button
+    Friend WithEvents lblシーズン As System.Windows.Forms.Label
+    Friend WithEvents lbl選択件数_レポート As System.Windows.Forms.Label
+    Public WithEvents btn選択_レポート As System.Windows.Forms.Button
+    Friend WithEvents lblレポート As System.Windows.Forms.Label
+    Friend WithEvents mrsMEISAI As GrapeCity.Win.ElTabelle.MultiRowSheet
+End Class
