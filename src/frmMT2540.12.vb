@@ -116,7 +116,7 @@ Partial Public Class frmMT2540
             fncSQL_ZAIKO_投入日基準 += "                AND    A.TENPO         =  0                                   " & vbCrLf
         End If
         fncSQL_ZAIKO_投入日基準 += "                    AND    A.SSDATE BETWEEN " & gudt検索条件.int投入期間_F & " AND " & gudt検索条件.int投入期間_T & vbCrLf
-        fncSQL_ZAIKO_投入日基準 += strMAKER & strSIIRE & strKISETU & strBUMON & strHINBAN & strZKUBN & strTANTO
+        fncSQL_ZAIKO_投入日基準 += strMAKER & strSIIRE & strKISETU & strBUMON & strHINBAN & strZKUBN
         fncSQL_ZAIKO_投入日基準 += Replace(strTANTO, "syh.", "A.")
         ' These filters are written for the syh alias. Here SYOHN is aliased A, so the prefix is
         ' swapped.

@@ -522,7 +522,7 @@ Partial Public Class frmMT2540
         '並べ替え順位 初期化
         For intR As Integer = 0 To mrsMEISAI.ColumnHeaders.MaxRows - 1
             For intc As Integer = 0 To mrsMEISAI.ColumnHeaders.MaxColumns - 1
-                mMEISAI_Order(intR, intc) = "ASC"
+                mMEISAI_Order(intR, intc) = ""
             Next
         Next
 

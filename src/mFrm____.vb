@@ -518,7 +518,6 @@ Public Class mFrm品番選択
         Dim iiii As Integer
         Dim strGroup As String
         Dim intGRUP As Integer
-        Dim intBUMON As Integer
         Dim strHENPO As String
 
         Call FncグループGet_Exec()

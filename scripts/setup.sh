@@ -1,0 +1,13 @@
+#!/usr/bin/env bash
+# Installs what the build, the program and the tests need on a Debian 12 machine (run as root).
+set -euo pipefail
+export DEBIAN_FRONTEND=noninteractive
+need=""
+for p in mono-devel libmono-system-windows-forms4.0-cil libmono-i18n-cjk4.0-cil postgresql-15-orafce \
+         xvfb xauth fonts-ipafont-gothic cups printer-driver-cups-pdf poppler-utils; do
+  dpkg -s "$p" >/dev/null 2>&1 || need="$need $p"
+done
+if [ -n "$need" ]; then
+  apt-get update
+  apt-get install -y --no-install-recommends $need
+fi

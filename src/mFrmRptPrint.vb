@@ -1,0 +1,95 @@
+'************************************************************************************************
+'* 帳票出力ダイアログ
+'*   RptMT2540_Out を gdtbMain で作成し、gintPrintType により
+'*     1 = プレビュー表示（頁送り・印刷可、利用者が閉じる）
+'*     2 = gstrPrinterNm（空なら既定のプリンター）へ印刷して閉じる
+'*     3 = gobjCommDB.mstrCSV_Write_File_Name へＰＤＦ出力して閉じる
+'************************************************************************************************
+Public Class mFrmRptPrint
+    Inherits Form
+
+    Private mrptOut As RptMT2540_Out
+    Private WithEvents mviewer As Global.ActiveReports.Viewer.Viewer
+    Private WithEvents cmdExit As Button
+    Private lblMsg As System.Windows.Forms.Label
+
+#Region "メソッド定義"
+    Public Sub New()
+        Me.Text = gHeaderTitle
+        Me.StartPosition = FormStartPosition.CenterScreen
+        Me.KeyPreview = True
+    End Sub
+#End Region
+
+#Region "ロード時の処理"
+    Private Sub mFrmRptPrint_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+
+        '帳票作成
+        mrptOut = New RptMT2540_Out
+        mrptOut.Run()
+
+        If gintPrintType = 1 Then
+            'プレビュー
+            Me.Size = New Size(1200, 900)
+            Me.WindowState = FormWindowState.Maximized
+
+            cmdExit = New Button With {.Name = "cmdExit", .Text = "閉じる", .Dock = DockStyle.Bottom, .Height = 32}
+            mviewer = New Global.ActiveReports.Viewer.Viewer With {.Name = "viewer", .Dock = DockStyle.Fill}
+            mviewer.PrinterName = If(gstrPrinterNm, "")
+            Me.Controls.Add(mviewer)
+            Me.Controls.Add(cmdExit)
+            mviewer.Document = mrptOut
+        Else
+            '印刷・ＰＤＦ出力中の表示
+            Me.FormBorderStyle = FormBorderStyle.FixedDialog
+            Me.ControlBox = False
+            Me.ClientSize = New Size(320, 80)
+            lblMsg = New System.Windows.Forms.Label With {.Dock = DockStyle.Fill, .TextAlign = ContentAlignment.MiddleCenter}
+            lblMsg.Text = If(gintPrintType = 2, "印刷中です・・・", "ＰＤＦ出力中です・・・")
+            Me.Controls.Add(lblMsg)
+        End If
+
+    End Sub
+
+    Private Sub mFrmRptPrint_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
+
+        If gintPrintType = 1 Then Exit Sub
+
+        Application.DoEvents()
+        Try
+            If gintPrintType = 2 Then
+                '印刷（プリンター名が空なら既定のプリンター）
+                mrptOut.Print(If(gstrPrinterNm, "").Trim)
+            ElseIf gintPrintType = 3 Then
+                'ＰＤＦ出力
+                Dim pdf As New Global.ActiveReports.Export.Pdf.PdfExport
+                pdf.Export(mrptOut, gobjCommDB.mstrCSV_Write_File_Name)
+            End If
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+        End Try
+        Me.Close()
+
+    End Sub
+#End Region
+
+#Region "ボタン・キー処理"
+    Private Sub cmdExit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdExit.Click
+        Me.Close()
+    End Sub
+
+    Private Sub mFrmRptPrint_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles MyBase.KeyDown
+        'プレビュー中：Esc=閉じる、PageUp/PageDown=頁送り
+        If mviewer Is Nothing Then Exit Sub
+        Select Case e.KeyCode
+            Case Keys.Escape
+                Me.Close()
+            Case Keys.PageDown
+                mviewer.CurrentPage += 1
+            Case Keys.PageUp
+                mviewer.CurrentPage -= 1
+        End Select
+    End Sub
+#End Region
+
+End Class

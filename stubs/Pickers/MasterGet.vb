@@ -1,0 +1,200 @@
+' Stand-in for the maker's master search dialog frmMASTER_GET.mfrmMASTER_GET: a modal list of the
+' codes and names of one master (14 = staff, TANTO) for a company, narrowed by a search box and by
+' up to two code ranges; a choice hands back its code and name.
+Imports System.Data.OracleClient
+
+Namespace frmMASTER_GET
+
+    Public Class mfrmMASTER_GET
+        Inherits Form
+
+        Public mcnnMate As OracleConnection
+        Public mobjCmn As clsCommDB.mclsCommDB
+        Public mintInMaster As Integer
+        Public mintInKaisya As Integer
+        Public mblnInCond1_Flag As Boolean
+        Public mstrInCond1_Name As String = ""
+        Public mlngInCond1_From As Long
+        Public mlngInCond1_To As Long
+        Public mblnInCond2_Flag As Boolean
+        Public mstrInCond2_Name As String = ""
+        Public mlngInCond2_From As Long
+        Public mlngInCond2_To As Long
+        Public mblnOutFlag As Boolean
+        Public mlngOutCD As Long
+        Public mstrOutNM As String = ""
+
+        Private Const mstrPGMID As String = "frmMASTER_GET"
+        ' Every row of the master (CD, NM), and the rows the search box lets through.
+        Private ReadOnly mdtbAll As New DataTable
+        Private ReadOnly mdtbView As New DataTable
+
+        Private ReadOnly lblTITLE As New Label With {.Name = "lblTITLE", .Dock = DockStyle.Top, .Height = 32,
+            .BackColor = Color.Blue, .ForeColor = Color.Yellow, .TextAlign = ContentAlignment.MiddleCenter}
+        Private ReadOnly lblCond1 As New Label With {.Name = "lblCond1", .Dock = DockStyle.Top, .Height = 25,
+            .TextAlign = ContentAlignment.MiddleLeft}
+        Private ReadOnly lblCond2 As New Label With {.Name = "lblCond2", .Dock = DockStyle.Top, .Height = 25,
+            .TextAlign = ContentAlignment.MiddleLeft}
+        Private WithEvents txtSearch As New TextBox With {.Name = "txtSearch", .Location = New Point(60, 6), .Width = 270}
+        Private WithEvents dgvList As New DataGridView With {.Name = "dgvList", .Dock = DockStyle.Fill}
+        Private WithEvents cmdExit As Button
+        Private WithEvents cmd選択 As Button
+
+        Public Sub New()
+            For Each dtb In {mdtbAll, mdtbView}
+                dtb.Columns.Add("CD", GetType(Long))
+                dtb.Columns.Add("NM", GetType(String))
+            Next
+            With dgvList
+                .AutoGenerateColumns = False
+                .AllowUserToAddRows = False
+                .AllowUserToDeleteRows = False
+                .AllowUserToResizeRows = False
+                .ReadOnly = True
+                .RowHeadersVisible = False
+                .MultiSelect = False
+                .SelectionMode = DataGridViewSelectionMode.FullRowSelect
+                .AlternatingRowsDefaultCellStyle.BackColor = Color.LightCyan
+                .Columns.Add(New DataGridViewTextBoxColumn With {.Name = "CD", .DataPropertyName = "CD", .HeaderText = "ｺｰﾄﾞ",
+                    .Width = 80, .SortMode = DataGridViewColumnSortMode.NotSortable})
+                .Columns(0).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+                .Columns.Add(New DataGridViewTextBoxColumn With {.Name = "NM", .DataPropertyName = "NM", .HeaderText = "名称",
+                    .AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill, .SortMode = DataGridViewColumnSortMode.NotSortable})
+                .DataSource = mdtbView
+            End With
+
+            Dim pnlSearch As New Panel With {.Name = "pnlSearch", .Dock = DockStyle.Top, .Height = 32}
+            pnlSearch.Controls.Add(New Label With {.Text = "検索", .Location = New Point(6, 9), .AutoSize = True})
+            pnlSearch.Controls.Add(txtSearch)
+
+            Dim pnlFoot As New Panel With {.Name = "pnlFoot", .Dock = DockStyle.Bottom, .Height = 60,
+                .BackColor = Color.FromArgb(192, 192, 255), .BorderStyle = BorderStyle.Fixed3D}
+            cmdExit = PickerParts.ListPicker.fncButton(pnlFoot, "cmdExit", "戻る", "F1", 6, Color.LightCoral)
+            cmd選択 = PickerParts.ListPicker.fncButton(pnlFoot, "cmd選択", "選択", "F12", 268, Color.WhiteSmoke)
+
+            ClientSize = New Size(363, 444)
+            ControlBox = False
+            FormBorderStyle = FormBorderStyle.Fixed3D
+            StartPosition = FormStartPosition.CenterScreen
+            KeyPreview = True
+            ' Docking runs from the last control added to the first; a hidden range line takes no room.
+            Controls.Add(dgvList)
+            Controls.Add(pnlFoot)
+            Controls.Add(lblCond2)
+            Controls.Add(lblCond1)
+            Controls.Add(pnlSearch)
+            Controls.Add(lblTITLE)
+        End Sub
+
+        ''' <summary>The table and the title of a master kind; the program passes only 14.</summary>
+        Private Shared Function fncMaster(ByVal intMaster As Integer, ByRef strTitle As String) As String
+            Select Case intMaster
+                Case 14 : strTitle = "担当者" : Return "TANTO"
+                Case Else : strTitle = "マスタ" : Return Nothing
+            End Select
+        End Function
+
+        ' Runs each time the reused form is shown.
+        Protected Overrides Sub OnVisibleChanged(ByVal e As EventArgs)
+            MyBase.OnVisibleChanged(e)
+            If Not Visible Then Return
+            mblnOutFlag = False
+            mlngOutCD = 0
+            mstrOutNM = ""
+            Dim strTitle As String = ""
+            Dim strTable As String = fncMaster(mintInMaster, strTitle)
+            Text = strTitle & "検索"
+            lblTITLE.Text = strTitle & "検索"
+            dgvList.Columns("NM").HeaderText = strTitle & "名称"
+            lblCond1.Visible = mblnInCond1_Flag
+            lblCond1.Text = "  " & mstrInCond1_Name & " : " & mlngInCond1_From & " ～ " & mlngInCond1_To
+            lblCond2.Visible = mblnInCond2_Flag
+            lblCond2.Text = "  " & mstrInCond2_Name & " : " & mlngInCond2_From & " ～ " & mlngInCond2_To
+
+            mdtbAll.Rows.Clear()
+            If strTable IsNot Nothing Then
+                Dim strSQL As String = "SELECT CD, COALESCE(NM, ' ') AS NM FROM " & strTable & " WHERE KAISYA = :KAISYA"
+                If mblnInCond1_Flag Then strSQL &= " AND CD BETWEEN :F1 AND :T1"
+                If mblnInCond2_Flag Then strSQL &= " AND CD BETWEEN :F2 AND :T2"
+                Dim cmd As New OracleCommand(strSQL & " ORDER BY CD", If(mcnnMate, mobjCmn.mcnnMate))
+                cmd.Parameters.AddWithValue("KAISYA", mintInKaisya)
+                cmd.Parameters.AddWithValue("F1", mlngInCond1_From)
+                cmd.Parameters.AddWithValue("T1", mlngInCond1_To)
+                cmd.Parameters.AddWithValue("F2", mlngInCond2_From)
+                cmd.Parameters.AddWithValue("T2", mlngInCond2_To)
+                Try
+                    Using reader As OracleDataReader = cmd.ExecuteReader()
+                        While reader.Read()
+                            mdtbAll.Rows.Add(CLng(reader("CD")), CStr(reader("NM")))
+                        End While
+                    End Using
+                Catch ex As Exception
+                    If mobjCmn IsNot Nothing Then mobjCmn.psbログ出力ERR(mstrPGMID, cmd.CommandText, ex)
+                End Try
+            End If
+            If txtSearch.Text = "" Then subFilter() Else txtSearch.Text = ""
+            txtSearch.Focus()
+        End Sub
+
+        ''' <summary>Lists the rows whose code starts with, or whose name holds, the search text.</summary>
+        Private Sub subFilter()
+            Dim strKey As String = txtSearch.Text.Trim()
+            mdtbView.Rows.Clear()
+            For Each row As DataRow In mdtbAll.Rows
+                If strKey = "" OrElse CStr(row("CD")).StartsWith(strKey) OrElse
+                   CStr(row("NM")).IndexOf(strKey, StringComparison.OrdinalIgnoreCase) >= 0 Then
+                    mdtbView.Rows.Add(row.ItemArray)
+                End If
+            Next
+        End Sub
+
+        Private Sub subChoose()
+            If dgvList.CurrentRow Is Nothing Then Return
+            Dim row As DataRow = CType(dgvList.CurrentRow.DataBoundItem, DataRowView).Row
+            mlngOutCD = CLng(row("CD"))
+            mstrOutNM = CStr(row("NM"))
+            mblnOutFlag = True
+            DialogResult = DialogResult.OK
+        End Sub
+
+        Private Sub subCancel()
+            mblnOutFlag = False
+            DialogResult = DialogResult.Cancel
+        End Sub
+
+        ' Enter and Esc are taken here, before the list or the search box acts on them.
+        Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
+            Select Case keyData
+                Case Keys.Enter : subChoose() : Return True
+                Case Keys.Escape : subCancel() : Return True
+            End Select
+            Return MyBase.ProcessCmdKey(msg, keyData)
+        End Function
+
+        Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
+            Select Case e.KeyCode
+                Case Keys.F1, Keys.Escape : subCancel() : e.Handled = True
+                Case Keys.F12, Keys.Enter : subChoose() : e.Handled = True
+            End Select
+            MyBase.OnKeyDown(e)
+        End Sub
+
+        Private Sub txtSearch_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles txtSearch.TextChanged
+            subFilter()
+        End Sub
+
+        Private Sub dgvList_CellDoubleClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles dgvList.CellDoubleClick
+            If e.RowIndex >= 0 Then subChoose()
+        End Sub
+
+        Private Sub cmdExit_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdExit.Click
+            subCancel()
+        End Sub
+
+        Private Sub cmd選択_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmd選択.Click
+            subChoose()
+        End Sub
+
+    End Class
+
+End Namespace
