@@ -25,7 +25,7 @@ Module modMyTool
     ''' <summary>The number in a text box, separators "/" ignored ("2026/12/01" gives 20261201); 0 when it is no number.</summary>
     Public Function fncCheck_CInt(ByVal strText As String) As Integer
         Dim intValue As Integer
-        If Integer.TryParse(Replace(strText, "/", "").Trim, intValue) Then Return intValue
+        If Integer.TryParse(If(strText, "").Replace("/", "").Trim, intValue) Then Return intValue
         Return 0
     End Function
 

@@ -85,10 +85,21 @@ Friend Module UI
                    End Function)
     End Function
 
-    ''' <summary>Presses a key on a control as the keyboard does: a key message through its window procedure.</summary>
-    Public Sub Key(ByVal ctl As Control, ByVal keyCode As Keys)
-        Dim msg As System.Windows.Forms.Message = System.Windows.Forms.Message.Create(ctl.Handle, &H100, New IntPtr(CInt(keyCode)), IntPtr.Zero)
+    ''' <summary>Hands a window message to a control's window procedure, as the window system does.</summary>
+    Private Sub subSend(ByVal ctl As Control, ByVal intMsg As Integer, ByVal intWParam As Integer, ByVal intLParam As Integer)
+        Dim msg As System.Windows.Forms.Message = System.Windows.Forms.Message.Create(ctl.Handle, intMsg, New IntPtr(intWParam), New IntPtr(intLParam))
         GetType(Control).GetMethod("WndProc", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(ctl, New Object() {msg})
+    End Sub
+
+    ''' <summary>Presses a key on a control as the keyboard does.</summary>
+    Public Sub Key(ByVal ctl As Control, ByVal keyCode As Keys)
+        subSend(ctl, &H100, CInt(keyCode), 0)
+    End Sub
+
+    ''' <summary>Clicks the left mouse button on a control at a point of its client area.</summary>
+    Public Sub Click(ByVal ctl As Control, ByVal x As Integer, ByVal y As Integer)
+        subSend(ctl, &H201, 1, (y << 16) Or x)
+        subSend(ctl, &H202, 0, (y << 16) Or x)
     End Sub
 
     ''' <summary>Types text into a box: focus, text, then focus moves on so that it is validated.</summary>
