@@ -15,7 +15,7 @@ Namespace PickerParts
         Private ReadOnly mdtbMain As New DataTable
 
         Private ReadOnly lblTITLE As New Label With {.Name = "lblTITLE", .Dock = DockStyle.Top, .Height = 32,
-            .BackColor = Color.Blue, .ForeColor = Color.Yellow, .TextAlign = ContentAlignment.MiddleCenter}
+            .Font = New Font(SystemFonts.DefaultFont.FontFamily, 14.25!, FontStyle.Bold), .BackColor = Color.Blue, .ForeColor = Color.Yellow, .TextAlign = ContentAlignment.MiddleCenter}
         Private WithEvents dgvList As New DataGridView With {.Name = "dgvList", .Dock = DockStyle.Fill}
         Private WithEvents cmdExit As Button
         Private WithEvents cmd全選択 As Button
@@ -38,17 +38,18 @@ Namespace PickerParts
                 .AllowUserToAddRows = False
                 .AllowUserToDeleteRows = False
                 .AllowUserToResizeRows = False
+                .ReadOnly = True
                 .RowHeadersVisible = False
                 .MultiSelect = False
                 .SelectionMode = DataGridViewSelectionMode.FullRowSelect
                 .AlternatingRowsDefaultCellStyle.BackColor = Color.LightCyan
                 .Columns.Add(New DataGridViewTextBoxColumn With {.Name = "CD", .DataPropertyName = "CD", .HeaderText = "ｺｰﾄﾞ*",
-                    .Width = 80, .ReadOnly = True, .SortMode = DataGridViewColumnSortMode.NotSortable})
+                    .Width = 80, .SortMode = DataGridViewColumnSortMode.NotSortable})
                 .Columns(0).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                 .Columns.Add(New DataGridViewTextBoxColumn With {.Name = "NM", .DataPropertyName = "NM", .HeaderText = "名称*",
-                    .Width = 202, .ReadOnly = True, .SortMode = DataGridViewColumnSortMode.NotSortable})
+                    .Width = 202, .SortMode = DataGridViewColumnSortMode.NotSortable})
                 .Columns.Add(New DataGridViewCheckBoxColumn With {.Name = "SEL", .DataPropertyName = "SEL", .HeaderText = "選択*",
-                    .Width = 50})
+                    .Width = 50, .SortMode = DataGridViewColumnSortMode.NotSortable})
                 .DataSource = mdtbMain
             End With
 
@@ -125,14 +126,12 @@ Namespace PickerParts
         End Sub
 
         Private Sub subSetAll(ByVal blnSEL As Boolean)
-            dgvList.EndEdit()
             For Each row As DataRow In mdtbMain.Rows
                 row("SEL") = blnSEL
             Next
         End Sub
 
         Private Sub subChoose()
-            dgvList.EndEdit()
             RaiseEvent Chosen(mdtbMain.Copy())
             mfrm.DialogResult = DialogResult.OK
         End Sub
@@ -165,16 +164,19 @@ Namespace PickerParts
             subChoose()
         End Sub
 
-        ' A double click on the code or the name toggles the row's tick; the tick box itself toggles
-        ' with a single click, committed at once.
-        Private Sub dgvList_CellDoubleClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles dgvList.CellDoubleClick
-            If e.RowIndex < 0 OrElse dgvList.Columns(e.ColumnIndex).Name = "SEL" Then Return
-            Dim row As DataRow = CType(dgvList.Rows(e.RowIndex).DataBoundItem, DataRowView).Row
+        ' A click on the tick box, or a double click on the code or the name, toggles the row's tick.
+        ' The list itself is read-only: the tick is set here on the bound row.
+        Private Sub subToggle(ByVal intRow As Integer)
+            Dim row As DataRow = CType(dgvList.Rows(intRow).DataBoundItem, DataRowView).Row
             row("SEL") = Not CBool(row("SEL"))
         End Sub
 
-        Private Sub dgvList_CurrentCellDirtyStateChanged(ByVal sender As Object, ByVal e As EventArgs) Handles dgvList.CurrentCellDirtyStateChanged
-            If dgvList.IsCurrentCellDirty Then dgvList.CommitEdit(DataGridViewDataErrorContexts.Commit)
+        Private Sub dgvList_CellClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles dgvList.CellClick
+            If e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 AndAlso dgvList.Columns(e.ColumnIndex).Name = "SEL" Then subToggle(e.RowIndex)
+        End Sub
+
+        Private Sub dgvList_CellDoubleClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles dgvList.CellDoubleClick
+            If e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 AndAlso dgvList.Columns(e.ColumnIndex).Name <> "SEL" Then subToggle(e.RowIndex)
         End Sub
 
     End Class

@@ -30,7 +30,7 @@ Namespace frmMASTER_GET
         Private ReadOnly mdtbView As New DataTable
 
         Private ReadOnly lblTITLE As New Label With {.Name = "lblTITLE", .Dock = DockStyle.Top, .Height = 32,
-            .BackColor = Color.Blue, .ForeColor = Color.Yellow, .TextAlign = ContentAlignment.MiddleCenter}
+            .Font = New Font(SystemFonts.DefaultFont.FontFamily, 14.25!, FontStyle.Bold), .BackColor = Color.Blue, .ForeColor = Color.Yellow, .TextAlign = ContentAlignment.MiddleCenter}
         Private ReadOnly lblCond1 As New Label With {.Name = "lblCond1", .Dock = DockStyle.Top, .Height = 25,
             .TextAlign = ContentAlignment.MiddleLeft}
         Private ReadOnly lblCond2 As New Label With {.Name = "lblCond2", .Dock = DockStyle.Top, .Height = 25,
@@ -148,9 +148,12 @@ Namespace frmMASTER_GET
             Next
         End Sub
 
-        Private Sub subChoose()
-            If dgvList.CurrentRow Is Nothing Then Return
-            Dim row As DataRow = CType(dgvList.CurrentRow.DataBoundItem, DataRowView).Row
+        ''' <summary>Hands back the given row, or the current one (the first when none is current).</summary>
+        Private Sub subChoose(Optional ByVal intRow As Integer = -1)
+            If intRow < 0 AndAlso dgvList.CurrentRow IsNot Nothing Then intRow = dgvList.CurrentRow.Index
+            If intRow < 0 Then intRow = 0
+            If intRow >= dgvList.RowCount Then Return
+            Dim row As DataRow = CType(dgvList.Rows(intRow).DataBoundItem, DataRowView).Row
             mlngOutCD = CLng(row("CD"))
             mstrOutNM = CStr(row("NM"))
             mblnOutFlag = True
@@ -184,7 +187,7 @@ Namespace frmMASTER_GET
         End Sub
 
         Private Sub dgvList_CellDoubleClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles dgvList.CellDoubleClick
-            If e.RowIndex >= 0 Then subChoose()
+            If e.RowIndex >= 0 Then subChoose(e.RowIndex)
         End Sub
 
         Private Sub cmdExit_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdExit.Click
