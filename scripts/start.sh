@@ -11,7 +11,7 @@ if ! su postgres -c "psql -Atc \"SELECT 1 FROM pg_database WHERE datname = 'mt25
   bash scripts/db.sh mt2540 db/seed.sql
 fi
 dotnet build src/MT2540.vbproj -nologo -v q
-export MONO_IOMAP=all
+export MONO_IOMAP=all MONO_WINFORMS_XIM_STYLE=disabled
 if [ -n "${DISPLAY:-}" ]; then
   exec mono bin/MT2540.exe "$@"
 else

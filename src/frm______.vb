@@ -28,7 +28,7 @@ Public Class mFrmレポート選択
 
         Me.Text = mstr名称.Trim & "選択"
         lblTITLE.Text = mstr名称.Trim & "選択"
-        txtReportCode.Lines = mstrReportCode
+        If mstrReportCode IsNot Nothing Then txtReportCode.Lines = mstrReportCode
     End Sub
 
     Private Sub mfrm_FormClosed(ByVal sender As Object, _

@@ -22,8 +22,7 @@ Public Class OutputTests
                        buttons.First(Function(b) b.Text = "Save").PerformClick()
                    End If
                End Sub)
-        UI.WaitUntil(Function() Not dlg.Visible, "the save dialog to close")
-        UI.Idle()
+        UI.WaitPosted()
     End Sub
 
     <Fact>
@@ -64,7 +63,6 @@ Public Class OutputTests
             Dim strFile As String = Path.Combine(Work, "report.PDF")
             s.FkeyOpening(7)
             SaveAs(strFile)
-            UI.WaitUntil(Function() Not Application.OpenForms.OfType(Of mFrmRptPrint)().Any(), "the report to be written")
             Dim strText As String = Run("pdftotext", "-layout " & strFile & " -")
             Assert.Contains("ファーストセラー", strText)
             Assert.Contains("全店舗", strText)
@@ -94,7 +92,7 @@ Public Class OutputTests
                        Assert.Equal("1 / 1 頁", UI.Find(Of Label)(frm, "lblPage").Text)
                        UI.Find(Of Button)(frm, "cmdExit").PerformClick()
                    End Sub)
-            UI.WaitUntil(Function() Not frm.Visible, "the preview to close")
+            UI.WaitPosted()
         End Using
     End Sub
 
@@ -108,7 +106,7 @@ Public Class OutputTests
                        frm.cboPrinter.SelectedItem = "PDF"
                        frm.cmd設定.PerformClick()
                    End Sub)
-            UI.WaitUntil(Function() Not frm.Visible, "the settings to close")
+            UI.WaitPosted()
             Assert.Equal("PDF", UI.Run(Function() gstrPrinterNm))
         End Using
         Using s As New Screen(blnKeepDefinition:=True)

@@ -36,10 +36,32 @@ Friend Module UI
         mctlInvoker.Invoke(a)
     End Sub
 
+    Private mintPosted As Integer
+    Private mexPosted As Exception
+
     ''' <summary>Starts a on the UI thread without waiting: for an action that opens a modal dialog.</summary>
     Public Sub Post(ByVal a As Action)
         subStart()
-        mctlInvoker.BeginInvoke(a)
+        Threading.Interlocked.Increment(mintPosted)
+        mctlInvoker.BeginInvoke(Sub()
+                                    Try
+                                        a()
+                                    Catch ex As Exception
+                                        mexPosted = ex
+                                    Finally
+                                        Threading.Interlocked.Decrement(mintPosted)
+                                    End Try
+                                End Sub)
+    End Sub
+
+    ''' <summary>Waits until every action posted has run to its end (after its dialogs closed).</summary>
+    Public Sub WaitPosted()
+        WaitUntil(Function() mintPosted = 0, "the posted actions")
+        If mexPosted IsNot Nothing Then
+            Dim ex As Exception = mexPosted
+            mexPosted = Nothing
+            Throw New Exception("a posted action failed", ex)
+        End If
     End Sub
 
     Public Sub WaitUntil(ByVal condition As Func(Of Boolean), Optional ByVal strWhat As String = "condition", Optional ByVal intSeconds As Integer = 30)
@@ -100,6 +122,13 @@ Friend Module UI
     Public Sub Click(ByVal ctl As Control, ByVal x As Integer, ByVal y As Integer)
         subSend(ctl, &H201, 1, (y << 16) Or x)
         subSend(ctl, &H202, 0, (y << 16) Or x)
+    End Sub
+
+    ''' <summary>Clicks the cell of column strColumn in the row whose strKeyColumn is key.</summary>
+    Public Sub ClickCell(ByVal dgv As DataGridView, ByVal strKeyColumn As String, ByVal key As Object, ByVal strColumn As String)
+        Dim row As DataGridViewRow = dgv.Rows.Cast(Of DataGridViewRow)().First(Function(r) CLng(r.Cells(strKeyColumn).Value) = CLng(key))
+        Dim rect As Rectangle = dgv.GetCellDisplayRectangle(dgv.Columns(strColumn).Index, row.Index, False)
+        Click(dgv, rect.X + rect.Width \ 2, rect.Y + rect.Height \ 2)
     End Sub
 
     ''' <summary>Types text into a box: focus, text, then focus moves on so that it is validated.</summary>

@@ -24,7 +24,9 @@ Namespace Frm部門選択
         ' A group range, when the caller sets it, narrows the code range.
         Public mintGroup_S As Integer = 0
         Public mintGroup_E As Integer = Integer.MaxValue
-        ''' <summary>0 = load from the master; otherwise rebuild the list from the first mintBumon_Max rows of mudtBUMON_SET.</summary>
+        ''' <summary>
+        ''' 0 = load from the master; otherwise show again the first mintBumon_Max rows of mudtBUMON_SET.
+        ''' </summary>
         Public mintBumon_Max As Integer
         Public mudtBUMON_SET() As B_Data
         Public mblnOutFlag As Boolean
@@ -42,9 +44,11 @@ Namespace Frm部門選択
             mblnOutFlag = False
             Dim saved As Object()() = Nothing
             If mintBumon_Max > 0 Then
-                saved = mudtBUMON_SET.Take(mintBumon_Max).Select(Function(u) New Object() {u.intCd, u.strBNM, u.blnBSEL}).ToArray()
+                saved = mudtBUMON_SET.Take(mintBumon_Max).Select(
+                    Function(u) New Object() {u.intCd, u.strBNM, u.blnBSEL}).ToArray()
             End If
-            mpick.Open(If(mcnnMate, gobjcommDB.mcnnMate), gobjcommDB, mstr名称, mint部門選択, Math.Max(mintBumon_S, mintGroup_S), Math.Min(mintBumon_E, mintGroup_E), saved)
+            mpick.Open(If(mcnnMate, gobjcommDB.mcnnMate), gobjcommDB, mstr名称, mint部門選択,
+                       Math.Max(mintBumon_S, mintGroup_S), Math.Min(mintBumon_E, mintGroup_E), saved)
         End Sub
 
         Private Sub mpick_Chosen(ByVal rows As DataTable) Handles mpick.Chosen

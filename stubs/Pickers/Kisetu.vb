@@ -21,7 +21,9 @@ Namespace Frm季節選択
         Public mint季節選択 As Integer
         Public mintKisetu_S As Integer = 0
         Public mintKisetu_E As Integer = 999999999
-        ''' <summary>0 = load from the master; otherwise rebuild the list from the first mintKisetu_Max rows of mudtKISETU_SET.</summary>
+        ''' <summary>
+        ''' 0 = load from the master; otherwise show again the first mintKisetu_Max rows of mudtKISETU_SET.
+        ''' </summary>
         Public mintKisetu_Max As Integer
         Public mudtKISETU_SET() As K_Data
         Public mblnOutFlag As Boolean
@@ -39,9 +41,11 @@ Namespace Frm季節選択
             mblnOutFlag = False
             Dim saved As Object()() = Nothing
             If mintKisetu_Max > 0 Then
-                saved = mudtKISETU_SET.Take(mintKisetu_Max).Select(Function(u) New Object() {u.intCd, u.strNM, u.blnSEL}).ToArray()
+                saved = mudtKISETU_SET.Take(mintKisetu_Max).Select(
+                    Function(u) New Object() {u.intCd, u.strNM, u.blnSEL}).ToArray()
             End If
-            mpick.Open(If(mcnnMate, gobjcommDB.mcnnMate), gobjcommDB, mstr名称, mint季節選択, mintKisetu_S, mintKisetu_E, saved)
+            mpick.Open(If(mcnnMate, gobjcommDB.mcnnMate), gobjcommDB, mstr名称, mint季節選択,
+                       mintKisetu_S, mintKisetu_E, saved)
         End Sub
 
         Private Sub mpick_Chosen(ByVal rows As DataTable) Handles mpick.Chosen

@@ -15,7 +15,8 @@ Namespace PickerParts
         Private ReadOnly mdtbMain As New DataTable
 
         Private ReadOnly lblTITLE As New Label With {.Name = "lblTITLE", .Dock = DockStyle.Top, .Height = 32,
-            .Font = New Font(SystemFonts.DefaultFont.FontFamily, 14.25!, FontStyle.Bold), .BackColor = Color.Blue, .ForeColor = Color.Yellow, .TextAlign = ContentAlignment.MiddleCenter}
+            .Font = New Font(SystemFonts.DefaultFont.FontFamily, 14.25!, FontStyle.Bold),
+            .BackColor = Color.Blue, .ForeColor = Color.Yellow, .TextAlign = ContentAlignment.MiddleCenter}
         Private WithEvents dgvList As New DataGridView With {.Name = "dgvList", .Dock = DockStyle.Fill}
         Private WithEvents cmdExit As Button
         Private WithEvents cmd全選択 As Button

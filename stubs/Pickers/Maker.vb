@@ -24,7 +24,9 @@ Namespace Frmメーカー選択
         ' A group range, when the caller sets it, narrows the code range.
         Public mintGroup_S As Integer = 0
         Public mintGroup_E As Integer = Integer.MaxValue
-        ''' <summary>0 = load from the master; otherwise rebuild the list from the first mintmaker_Max rows of mudtmaker_SET.</summary>
+        ''' <summary>
+        ''' 0 = load from the master; otherwise show again the first mintmaker_Max rows of mudtmaker_SET.
+        ''' </summary>
         Public mintmaker_Max As Integer
         Public mudtmaker_SET() As M_Data
         Public mblnOutFlag As Boolean
@@ -42,9 +44,11 @@ Namespace Frmメーカー選択
             mblnOutFlag = False
             Dim saved As Object()() = Nothing
             If mintmaker_Max > 0 Then
-                saved = mudtmaker_SET.Take(mintmaker_Max).Select(Function(u) New Object() {u.intCd, u.strNM, u.blnSEL}).ToArray()
+                saved = mudtmaker_SET.Take(mintmaker_Max).Select(
+                    Function(u) New Object() {u.intCd, u.strNM, u.blnSEL}).ToArray()
             End If
-            mpick.Open(If(mcnnMate, gobjcommDB.mcnnMate), gobjcommDB, mstr名称, mintメーカー選択, Math.Max(mintmaker_S, mintGroup_S), Math.Min(mintmaker_E, mintGroup_E), saved)
+            mpick.Open(If(mcnnMate, gobjcommDB.mcnnMate), gobjcommDB, mstr名称, mintメーカー選択,
+                       Math.Max(mintmaker_S, mintGroup_S), Math.Min(mintmaker_E, mintGroup_E), saved)
         End Sub
 
         Private Sub mpick_Chosen(ByVal rows As DataTable) Handles mpick.Chosen

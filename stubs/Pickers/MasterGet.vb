@@ -30,7 +30,8 @@ Namespace frmMASTER_GET
         Private ReadOnly mdtbView As New DataTable
 
         Private ReadOnly lblTITLE As New Label With {.Name = "lblTITLE", .Dock = DockStyle.Top, .Height = 32,
-            .Font = New Font(SystemFonts.DefaultFont.FontFamily, 14.25!, FontStyle.Bold), .BackColor = Color.Blue, .ForeColor = Color.Yellow, .TextAlign = ContentAlignment.MiddleCenter}
+            .Font = New Font(SystemFonts.DefaultFont.FontFamily, 14.25!, FontStyle.Bold),
+            .BackColor = Color.Blue, .ForeColor = Color.Yellow, .TextAlign = ContentAlignment.MiddleCenter}
         Private ReadOnly lblCond1 As New Label With {.Name = "lblCond1", .Dock = DockStyle.Top, .Height = 25,
             .TextAlign = ContentAlignment.MiddleLeft}
         Private ReadOnly lblCond2 As New Label With {.Name = "lblCond2", .Dock = DockStyle.Top, .Height = 25,

@@ -24,7 +24,9 @@ Namespace Frm仕入先選択
         ' A group range, when the caller sets it, narrows the code range.
         Public mintGroup_S As Integer = 0
         Public mintGroup_E As Integer = Integer.MaxValue
-        ''' <summary>0 = load from the master; otherwise rebuild the list from the first mintSiire_Max rows of mudtSiire_SET.</summary>
+        ''' <summary>
+        ''' 0 = load from the master; otherwise show again the first mintSiire_Max rows of mudtSiire_SET.
+        ''' </summary>
         Public mintSiire_Max As Integer
         Public mudtSiire_SET() As S_Data
         Public mblnOutFlag As Boolean
@@ -42,9 +44,11 @@ Namespace Frm仕入先選択
             mblnOutFlag = False
             Dim saved As Object()() = Nothing
             If mintSiire_Max > 0 Then
-                saved = mudtSiire_SET.Take(mintSiire_Max).Select(Function(u) New Object() {u.intCd, u.strNM, u.blnSEL}).ToArray()
+                saved = mudtSiire_SET.Take(mintSiire_Max).Select(
+                    Function(u) New Object() {u.intCd, u.strNM, u.blnSEL}).ToArray()
             End If
-            mpick.Open(If(mcnnMate, gobjcommDB.mcnnMate), gobjcommDB, mstr名称, mint仕入先選択, Math.Max(mintSiire_S, mintGroup_S), Math.Min(mintSiire_E, mintGroup_E), saved)
+            mpick.Open(If(mcnnMate, gobjcommDB.mcnnMate), gobjcommDB, mstr名称, mint仕入先選択,
+                       Math.Max(mintSiire_S, mintGroup_S), Math.Min(mintSiire_E, mintGroup_E), saved)
         End Sub
 
         Private Sub mpick_Chosen(ByVal rows As DataTable) Handles mpick.Chosen

@@ -21,7 +21,9 @@ Namespace Frm店舗選択
         Public mint店舗選択 As Integer
         Public mintTenpo_S As Integer = 0
         Public mintTenpo_E As Integer = 999999999
-        ''' <summary>0 = load from the master; otherwise rebuild the list from the first mintTenpo_Max rows of mudtTENPO_SET.</summary>
+        ''' <summary>
+        ''' 0 = load from the master; otherwise show again the first mintTenpo_Max rows of mudtTENPO_SET.
+        ''' </summary>
         Public mintTenpo_Max As Integer
         Public mudtTENPO_SET() As T_Data
         Public mblnOutFlag As Boolean
@@ -39,9 +41,11 @@ Namespace Frm店舗選択
             mblnOutFlag = False
             Dim saved As Object()() = Nothing
             If mintTenpo_Max > 0 Then
-                saved = mudtTENPO_SET.Take(mintTenpo_Max).Select(Function(u) New Object() {u.intCd, u.strTNM, u.blnTSEL}).ToArray()
+                saved = mudtTENPO_SET.Take(mintTenpo_Max).Select(
+                    Function(u) New Object() {u.intCd, u.strTNM, u.blnTSEL}).ToArray()
             End If
-            mpick.Open(If(mcnnMate, gobjcommDB.mcnnMate), gobjcommDB, mstr名称, mint店舗選択, mintTenpo_S, mintTenpo_E, saved)
+            mpick.Open(If(mcnnMate, gobjcommDB.mcnnMate), gobjcommDB, mstr名称, mint店舗選択,
+                       mintTenpo_S, mintTenpo_E, saved)
         End Sub
 
         Private Sub mpick_Chosen(ByVal rows As DataTable) Handles mpick.Chosen
