@@ -71,8 +71,9 @@ Public Class mFrmクラス選択
         mdtbMain.PrimaryKey = dataSET
         mdtbMain.Columns.Add("NM", GetType(String))
         mdtbMain.Columns("NM").DefaultValue = ""
-        mdtbMain.Columns.Add("SEL", GetType(Integer))
-        mdtbMain.Columns("SEL").DefaultValue = 0
+        ' Boolean, because Mono's grid shows and toggles the tick only for a Boolean; 1 and 0 set below convert.
+        mdtbMain.Columns.Add("SEL", GetType(Boolean))
+        mdtbMain.Columns("SEL").DefaultValue = False
     End Sub
 
     Public Sub New()
@@ -388,8 +389,6 @@ Public Class mFrmクラス選択
                 dRow = mdtbMain.NewRow()
                 dRow("CD") = .intCd
                 dRow("NM") = .strNM
-                ' A Boolean is stored here into the integer SEL column that subMdtbMain_Set
-                ' defines.
                 dRow("SEL") = .blnSEL
             End With
             mdtbMain.Rows.Add(dRow)

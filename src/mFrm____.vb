@@ -377,8 +377,9 @@ Public Class mFrm品番選択
         mdtbMain.Columns("BNM").DefaultValue = ""
         mdtbMain.Columns.Add("GRUP", GetType(Integer))
         mdtbMain.Columns("GRUP").DefaultValue = 0
-        mdtbMain.Columns.Add("BSEL", GetType(Integer))
-        mdtbMain.Columns("BSEL").DefaultValue = 0
+        ' The ticks are Boolean, because Mono's grid shows and toggles a tick only for a Boolean.
+        mdtbMain.Columns.Add("BSEL", GetType(Boolean))
+        mdtbMain.Columns("BSEL").DefaultValue = False
         mdtbMain.Columns.Add("BUMON", GetType(Integer))
         mdtbMain.Columns("BUMON").DefaultValue = 0
 
@@ -538,7 +539,7 @@ Public Class mFrm品番選択
         'メイン処理－各グループ・部門を再配分
         Call mdtbMain.Clear()
         For i = 0 To dgvGRUP.Rows.Count - 1   'If mintGroup_Max = 1 なら値は０になる
-            If CInt(dgvGRUP.Rows(i).Cells("GSEL").Value) = 1 Then
+            If CBool(dgvGRUP.Rows(i).Cells("GSEL").Value) Then
                 Call Sub部門追加(CInt(dgvGRUP.Rows(i).Cells("GRUP").Value))
 
             End If
@@ -766,6 +767,7 @@ Public Class mFrm品番選択
 
         'テーブル項目定義
         Call subMdtbMain_Set()
+        mdtbGroup.Columns.Add("GSEL", GetType(Boolean))
 
     End Sub
 

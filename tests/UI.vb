@@ -131,13 +131,6 @@ Friend Module UI
         Click(dgv, rect.X + rect.Width \ 2, rect.Y + rect.Height \ 2)
     End Sub
 
-    ''' <summary>Types text into a box: focus, text, then focus moves on so that it is validated.</summary>
-    Public Sub Type(ByVal box As TextBox, ByVal strText As String, ByVal nextControl As Control)
-        box.Focus()
-        box.Text = strText
-        nextControl.Focus()
-    End Sub
-
     ''' <summary>Finds a control of a form by its name, in any container.</summary>
     Public Function Find(Of T As Control)(ByVal parent As Control, ByVal strName As String) As T
         Return CType(parent.Controls.Find(strName, True).First(), T)

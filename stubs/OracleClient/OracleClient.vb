@@ -6,18 +6,10 @@ Imports Npgsql
 Namespace System.Data.OracleClient
 
     Public Class OracleConnection
-        Implements IDisposable
 
         Friend mcnn As NpgsqlConnection
 
         Public Property ConnectionString As String = ""
-
-        Public Sub New()
-        End Sub
-
-        Public Sub New(ByVal connectionString As String)
-            Me.ConnectionString = connectionString
-        End Sub
 
         Public ReadOnly Property State As ConnectionState
             Get
@@ -34,10 +26,6 @@ Namespace System.Data.OracleClient
         Public Sub Close()
             If mcnn IsNot Nothing Then mcnn.Close()
         End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            Close()
-        End Sub
     End Class
 
     Public Class OracleParameterCollection
@@ -47,14 +35,9 @@ Namespace System.Data.OracleClient
         Public Sub AddWithValue(ByVal parameterName As String, ByVal value As Object)
             mlist.Add(New KeyValuePair(Of String, Object)(parameterName.TrimStart(":"c), value))
         End Sub
-
-        Public Sub Clear()
-            mlist.Clear()
-        End Sub
     End Class
 
     Public Class OracleCommand
-        Implements IDisposable
 
         Public Property CommandType As CommandType = CommandType.Text
         Public Property CommandText As String = ""
@@ -81,20 +64,11 @@ Namespace System.Data.OracleClient
             Return New OracleDataReader(fncCommand().ExecuteReader())
         End Function
 
-        Public Function ExecuteNonQuery() As Integer
-            Using cmd = fncCommand()
-                Return cmd.ExecuteNonQuery()
-            End Using
-        End Function
-
         Public Function ExecuteScalar() As Object
             Using cmd = fncCommand()
                 Return cmd.ExecuteScalar()
             End Using
         End Function
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-        End Sub
     End Class
 
     ''' <summary>
