@@ -192,7 +192,8 @@ Namespace clsCommDB
                 Return True
             End Try
             Dim strFull As String = Path.GetFullPath(strFile)
-            For Each strFd As String In Directory.GetDirectories("/proc", "[0-9]*")
+            For Each strFd As String In Directory.GetDirectories("/proc")
+                If Not IsNumeric(Path.GetFileName(strFd)) Then Continue For
                 Try
                     For Each strLink As String In Directory.GetFiles(Path.Combine(strFd, "fd"))
                         If fncLinkTarget(strLink) = strFull Then Return True
