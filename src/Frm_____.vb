@@ -71,7 +71,7 @@ Public Class mFrmクラス選択
         mdtbMain.PrimaryKey = dataSET
         mdtbMain.Columns.Add("NM", GetType(String))
         mdtbMain.Columns("NM").DefaultValue = ""
-        ' Boolean, because Mono's grid shows and toggles the tick only for a Boolean; 1 and 0 set below convert.
+        ' Boolean, because Mono's grid shows and toggles a tick only for a Boolean.
         mdtbMain.Columns.Add("SEL", GetType(Boolean))
         mdtbMain.Columns("SEL").DefaultValue = False
     End Sub

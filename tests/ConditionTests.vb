@@ -110,6 +110,15 @@ Public Class ConditionTests
             UI.WaitPosted()
             Assert.Equal("1件", UI.Run(Function() s.Form.lbl選択件数_品番.Text))
             Assert.Equal(New Object() {4900000000042L}, SearchJans(s))
+            ' Reopened, it shows the ticked maker and item number again.
+            dlg = Open(Of mFrm品番選択)(s.Form.btn選択_品番)
+            UI.WaitUntil(Function() dlg.dgvBUMON.RowCount = 1, "the earlier item numbers")
+            UI.Run(Sub()
+                       Assert.True(CBool(dlg.dgvGRUP.Rows.Cast(Of DataGridViewRow).Single(Function(r) CInt(r.Cells("GRUP").Value) = 30).Cells("GSEL").Value))
+                       Assert.True(CBool(dlg.dgvBUMON.Rows(0).Cells("BSEL").Value))
+                       dlg.cmdExit.PerformClick()
+                   End Sub)
+            UI.WaitPosted()
         End Using
     End Sub
 
