@@ -584,7 +584,8 @@ Partial Public Class frmMT2540
                 '（SetFocus ⇒ KeyDown 発生）
                 'あまり望ましくないが暫定処置します。
                 mblnChk_Cancel = False
-                Call fnc検索ByMasterGet(-14, Nothing)
+                Dim lngSC_CD As Long = fnc検索ByMasterGet(-14, lblTantoNM)
+                If -1 < lngSC_CD Then DirectCast(txtTanto, TextBox).Text = lngSC_CD.ToString()
                 Call CntFP.cntsubFP_Disp(1)
 
                 Call subSetFocus_KeyControl()

@@ -149,6 +149,18 @@ Public Class ConditionTests
                        Assert.Equal("鈴木 一郎", f.lblTantoNM.Text)
                    End Sub)
             Assert.Equal(New Object() {4900000000042L}, SearchJans(s))
+            ' F13 opens the same search.
+            s.FkeyOpening(13)
+            dlg = UI.WaitForm(Of frmMASTER_GET.mfrmMASTER_GET)()
+            UI.Run(Sub()
+                       UI.Find(Of TextBox)(dlg, "txtSearch").Text = "佐藤"
+                       UI.Find(Of Button)(dlg, "cmd選択").PerformClick()
+                   End Sub)
+            UI.WaitPosted()
+            UI.Run(Sub()
+                       Assert.Equal("2", f.txtTanto.Text)
+                       Assert.Equal("佐藤 花子", f.lblTantoNM.Text)
+                   End Sub)
         End Using
     End Sub
 
