@@ -136,31 +136,21 @@ Public Class ConditionTests
                        Assert.Equal("2", f.txtTanto.Text)
                        Assert.Equal("佐藤 花子", f.lblTantoNM.Text)
                    End Sub)
-            Dim dlg = Open(Of frmMASTER_GET.mfrmMASTER_GET)(f.lblTantoCD)
-            Dim dgv As DataGridView = UI.Run(Function() UI.Find(Of DataGridView)(dlg, "dgvList"))
-            UI.WaitUntil(Function() dgv.RowCount = 3, "the staff")
-            UI.Run(Sub()
-                       UI.Find(Of TextBox)(dlg, "txtSearch").Text = "鈴木"
-                       UI.Find(Of Button)(dlg, "cmd選択").PerformClick()
-                   End Sub)
-            UI.WaitPosted()
-            UI.Run(Sub()
-                       Assert.Equal("5", f.txtTanto.Text)
-                       Assert.Equal("鈴木 一郎", f.lblTantoNM.Text)
-                   End Sub)
+            ' The search opens from the label of 担当 and by F13; the chosen staff fills code and name.
+            Dim choose = Sub(openSearch As Action, strName As String, strCode As String, strNM As String)
+                             openSearch()
+                             Dim dlg = UI.WaitForm(Of frmMASTER_GET.mfrmMASTER_GET)()
+                             UI.WaitUntil(Function() UI.Find(Of DataGridView)(dlg, "dgvList").RowCount = 3, "the staff")
+                             UI.Run(Sub()
+                                        UI.Find(Of TextBox)(dlg, "txtSearch").Text = strName
+                                        UI.Find(Of Button)(dlg, "cmd選択").PerformClick()
+                                    End Sub)
+                             UI.WaitPosted()
+                             Assert.Equal({strCode, strNM}, UI.Run(Function() {f.txtTanto.Text, f.lblTantoNM.Text}))
+                         End Sub
+            choose(Sub() UI.Post(Sub() UI.Click(f.lblTantoCD, 5, 5)), "鈴木", "5", "鈴木 一郎")
             Assert.Equal(New Object() {4900000000042L}, SearchJans(s))
-            ' F13 opens the same search.
-            s.FkeyOpening(13)
-            dlg = UI.WaitForm(Of frmMASTER_GET.mfrmMASTER_GET)()
-            UI.Run(Sub()
-                       UI.Find(Of TextBox)(dlg, "txtSearch").Text = "佐藤"
-                       UI.Find(Of Button)(dlg, "cmd選択").PerformClick()
-                   End Sub)
-            UI.WaitPosted()
-            UI.Run(Sub()
-                       Assert.Equal("2", f.txtTanto.Text)
-                       Assert.Equal("佐藤 花子", f.lblTantoNM.Text)
-                   End Sub)
+            choose(Sub() s.FkeyOpening(13), "佐藤", "2", "佐藤 花子")
         End Using
     End Sub
 
