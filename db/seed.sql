@@ -1,5 +1,6 @@
 -- MT2540 sample data for company 1.
--- Part 1: masters. Part 2: the hand-checked set of shared/SQL.md §4 (store 1, November 2026).
+-- Part 1: masters. Part 2: the hand-checked set of store 1 (November 2026), whose figures were
+-- worked out by hand.
 -- Part 3: products introduced this month (relative to CURRENT_DATE when loaded) in stores 1-3, so
 -- that the screen's defaults (投入期間 = first of this month to today, 指定日 = today) find rows.
 
@@ -59,7 +60,7 @@ INSERT INTO sname (kaisya, main, sub, nm, value1, value2) VALUES
     (1, 999, 97, '部門拡張区分２を除く', 0, 0),
     (1, 999, 302, '端数処理(原価・売価)', 0, 0);
 
--- 2. SQL.md §4: store 1, 投入期間 2026/11/01-11/30, 指定日 2026/12/10 ------------------------------
+-- 2. The hand-checked set of store 1: 投入期間 2026/11/01-11/30, 指定日 2026/12/10 ----------------
 
 INSERT INTO syohn (kaisya, tenpo, cd, ssdate, hinban, nm, dkin, ukin, colono, sizeno,
                    maker, siire, bumon, kisetu, tanto, class, repot) VALUES

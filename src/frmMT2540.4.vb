@@ -584,8 +584,7 @@ Partial Public Class frmMT2540
                 '（SetFocus ⇒ KeyDown 発生）
                 'あまり望ましくないが暫定処置します。
                 mblnChk_Cancel = False
-                Dim lngSC_CD As Long = fnc検索ByMasterGet(-14, lblTantoNM)
-                If -1 < lngSC_CD Then DirectCast(txtTanto, TextBox).Text = lngSC_CD.ToString()
+                Call fnc検索ByMasterGet(-14, Nothing)
                 Call CntFP.cntsubFP_Disp(1)
 
                 Call subSetFocus_KeyControl()
@@ -750,7 +749,9 @@ Partial Public Class frmMT2540
         cboTanto.Width += lblTantoNM.Width
     End Sub
     Private Sub cboTanto_DropDownClosed(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboTanto.DropDownClosed
-        cboTanto.Width -= lblTantoNM.Width
+        ' Under Mono a choice by mouse raises this twice (the focus move of SelectionChangeCommitted
+        ' closes the list first), so the combo narrows only while it is widened.
+        If cboTanto.Width > lblTantoNM.Width Then cboTanto.Width -= lblTantoNM.Width
         Me.btn選択_メーカー.Focus()
     End Sub
     Private Sub cboTanto_SelectionChangeCommitted(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboTanto.SelectionChangeCommitted
@@ -758,7 +759,6 @@ Partial Public Class frmMT2540
         ' same order as the table rows.
         DirectCast(txtTanto, TextBox).Text = gdtbTANTO.Rows(cboTanto.SelectedIndex)("CD").ToString()
         lblTantoNM.Text = gdtbTANTO.Rows(cboTanto.SelectedIndex)("NM").ToString()
-        cboTanto.Width -= lblTantoNM.Width
         Me.btn選択_メーカー.Focus()
     End Sub
 

@@ -7,52 +7,33 @@ Imports System.Xml.Serialization
 ''' definition (Xmlプリンター), used by the next print (gstrPrinterNm) and shown after the next start.
 ''' </summary>
 Public Class frmMT2540_設定
-    Inherits System.Windows.Forms.Form
 
-    Friend WithEvents cboPrinter As New ComboBox
-    Friend WithEvents cmd設定 As New Button
-    Friend WithEvents cmdExit As New Button
-
-    Private ReadOnly mstrFile As String = gstrAPL_PATH & "\INI\MT2540_ファーストセラー.xml"
-    Private ReadOnly Shift_JIS As System.Text.Encoding = System.Text.Encoding.GetEncoding("Shift_JIS")
-    Private ReadOnly serializer As New XmlSerializer(GetType(frmMT2540.XmlData))
+    Private mstrXml画面定義_File As String = gstrAPL_PATH & "\INI\MT2540_ファーストセラー.xml"
+    Private Shift_JIS As System.Text.Encoding = System.Text.Encoding.GetEncoding("Shift_JIS")
+    Private serializer As New XmlSerializer(GetType(frmMT2540.XmlData))
     Private mXml画面定義 As frmMT2540.XmlData
 
-    Public Sub New()
-        Dim lblPrinter As New Label
-
-        Text = gstrPGMID & " 設定"
-        FormBorderStyle = FormBorderStyle.FixedDialog
-        StartPosition = FormStartPosition.CenterScreen
-        MaximizeBox = False
-        MinimizeBox = False
-        KeyPreview = True
-        ClientSize = New Size(420, 110)
-        lblPrinter.Text = "ﾌﾟﾘﾝﾀｰ:"
-        lblPrinter.Location = New Point(12, 18)
-        lblPrinter.AutoSize = True
-        cboPrinter.DropDownStyle = ComboBoxStyle.DropDownList
-        cboPrinter.Location = New Point(90, 14)
-        cboPrinter.Width = 318
-        cmdExit.Text = "F1 戻る"
-        cmdExit.Location = New Point(12, 64)
-        cmdExit.Size = New Size(100, 32)
-        cmd設定.Text = "F12 設定"
-        cmd設定.Location = New Point(308, 64)
-        cmd設定.Size = New Size(100, 32)
-        Controls.AddRange(New Control() {lblPrinter, cboPrinter, cmdExit, cmd設定})
-    End Sub
-
+    ''************************************************************************************************
+    ''* 処理概要    ロード時（画面定義を読み、登録済みプリンターを表示）
+    ''* 関数名      Sub frmMT2540_設定_Load
+    ''************************************************************************************************
     Private Sub frmMT2540_設定_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
-        Using reader As New StreamReader(mstrFile, Shift_JIS)
-            mXml画面定義 = CType(serializer.Deserialize(reader), frmMT2540.XmlData)
-        End Using
+        Me.Text = gstrPGMID & " 設定"
+
+        Dim objStreamReader As New StreamReader(mstrXml画面定義_File, Shift_JIS)
+        mXml画面定義 = serializer.Deserialize(objStreamReader)
+        objStreamReader.Close()
+
         For Each strPrinter As String In PrinterSettings.InstalledPrinters
             cboPrinter.Items.Add(strPrinter)
         Next
-        cboPrinter.SelectedItem = modMyTool.fncCheckPrinter(If(mXml画面定義.Xmlプリンター, "").Trim)
+        cboPrinter.SelectedItem = fncCheckPrinter(Trim(mXml画面定義.Xmlプリンター))
     End Sub
 
+    ''************************************************************************************************
+    ''* 処理概要    キーダウン時（F1＝戻る、F12＝設定）
+    ''* 関数名      Sub frmMT2540_設定_KeyDown
+    ''************************************************************************************************
     Private Sub frmMT2540_設定_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles MyBase.KeyDown
         Select Case e.KeyCode
             Case Keys.F1
@@ -63,17 +44,25 @@ Public Class frmMT2540_設定
     End Sub
 
     Private Sub cmdExit_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdExit.Click
-        Close()
+        Me.Close()
     End Sub
 
+    ''************************************************************************************************
+    ''* 処理概要    設定（選んだプリンターを画面定義へ書込み、以後の印刷に使う）
+    ''* 関数名      Sub cmd設定_Click
+    ''************************************************************************************************
     Private Sub cmd設定_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmd設定.Click
+        Dim objStreamWriter As StreamWriter
+
         If cboPrinter.SelectedItem Is Nothing Then Exit Sub
         mXml画面定義.Xmlプリンター = CStr(cboPrinter.SelectedItem)
-        Using writer As New StreamWriter(mstrFile, False, Shift_JIS)
-            serializer.Serialize(writer, mXml画面定義)
-        End Using
+
+        objStreamWriter = New StreamWriter(mstrXml画面定義_File, False, Shift_JIS)
+        serializer.Serialize(objStreamWriter, mXml画面定義)
+        objStreamWriter.Close()
+
         gstrPrinterNm = mXml画面定義.Xmlプリンター
-        Close()
+        Me.Close()
     End Sub
 
 End Class

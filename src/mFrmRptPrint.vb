@@ -9,7 +9,7 @@ Public Class mFrmRptPrint
     Inherits Form
 
     Private mrptOut As RptMT2540_Out
-    Private WithEvents mviewer As Global.ActiveReports.Viewer.Viewer
+    Private mviewer As Global.ActiveReports.Viewer.Viewer
     Private WithEvents cmdExit As Button
     Private lblMsg As System.Windows.Forms.Label
 
@@ -17,7 +17,6 @@ Public Class mFrmRptPrint
     Public Sub New()
         Me.Text = gHeaderTitle
         Me.StartPosition = FormStartPosition.CenterScreen
-        Me.KeyPreview = True
     End Sub
 #End Region
 
@@ -30,12 +29,17 @@ Public Class mFrmRptPrint
 
         If gintPrintType = 1 Then
             'プレビュー
-            Me.Size = New Size(1200, 900)
             Me.WindowState = FormWindowState.Maximized
 
-            cmdExit = New Button With {.Name = "cmdExit", .Text = "閉じる", .Dock = DockStyle.Bottom, .Height = 32}
-            mviewer = New Global.ActiveReports.Viewer.Viewer With {.Name = "viewer", .Dock = DockStyle.Fill}
-            mviewer.PrinterName = If(gstrPrinterNm, "")
+            cmdExit = New Button
+            cmdExit.Name = "cmdExit"
+            cmdExit.Text = "閉じる"
+            cmdExit.Dock = DockStyle.Bottom
+            cmdExit.Height = 32
+            mviewer = New Global.ActiveReports.Viewer.Viewer
+            mviewer.Name = "viewer"
+            mviewer.Dock = DockStyle.Fill
+            mviewer.PrinterName = Trim(gstrPrinterNm)
             Me.Controls.Add(mviewer)
             Me.Controls.Add(cmdExit)
             mviewer.Document = mrptOut
@@ -44,8 +48,14 @@ Public Class mFrmRptPrint
             Me.FormBorderStyle = FormBorderStyle.FixedDialog
             Me.ControlBox = False
             Me.ClientSize = New Size(320, 80)
-            lblMsg = New System.Windows.Forms.Label With {.Dock = DockStyle.Fill, .TextAlign = ContentAlignment.MiddleCenter}
-            lblMsg.Text = If(gintPrintType = 2, "印刷中です・・・", "ＰＤＦ出力中です・・・")
+            lblMsg = New System.Windows.Forms.Label
+            lblMsg.Dock = DockStyle.Fill
+            lblMsg.TextAlign = ContentAlignment.MiddleCenter
+            If gintPrintType = 2 Then
+                lblMsg.Text = "印刷中です・・・"
+            Else
+                lblMsg.Text = "ＰＤＦ出力中です・・・"
+            End If
             Me.Controls.Add(lblMsg)
         End If
 
@@ -59,11 +69,11 @@ Public Class mFrmRptPrint
         Try
             If gintPrintType = 2 Then
                 '印刷（プリンター名が空なら既定のプリンター）
-                mrptOut.Print(If(gstrPrinterNm, "").Trim)
+                mrptOut.Print(Trim(gstrPrinterNm))
             ElseIf gintPrintType = 3 Then
                 'ＰＤＦ出力
-                Dim pdf As New Global.ActiveReports.Export.Pdf.PdfExport
-                pdf.Export(mrptOut, gobjCommDB.mstrCSV_Write_File_Name)
+                Dim objPdf As New Global.ActiveReports.Export.Pdf.PdfExport
+                objPdf.Export(mrptOut, gobjCommDB.mstrCSV_Write_File_Name)
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message, "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -73,22 +83,9 @@ Public Class mFrmRptPrint
     End Sub
 #End Region
 
-#Region "ボタン・キー処理"
+#Region "ボタン処理"
     Private Sub cmdExit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdExit.Click
         Me.Close()
-    End Sub
-
-    Private Sub mFrmRptPrint_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles MyBase.KeyDown
-        'プレビュー中：Esc=閉じる、PageUp/PageDown=頁送り
-        If mviewer Is Nothing Then Exit Sub
-        Select Case e.KeyCode
-            Case Keys.Escape
-                Me.Close()
-            Case Keys.PageDown
-                mviewer.CurrentPage += 1
-            Case Keys.PageUp
-                mviewer.CurrentPage -= 1
-        End Select
     End Sub
 #End Region
 

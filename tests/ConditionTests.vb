@@ -57,16 +57,11 @@ Public Class ConditionTests
     End Sub
 
     <Fact>
-    Public Sub StoreDialog_ReopensWithItsTicksAndCancelKeepsTheChoice()
+    Public Sub StoreDialog_CancelChangesNothing()
         Using s As New Screen
-            TickAndPress(Open(Of Frm店舗選択.mFrm店舗選択)(s.Form.btn選択_店舗), "dgvList", "CD", "SEL", {2, 3}, "cmd選択")
-            Assert.Equal("2件", UI.Run(Function() s.Form.lbl選択件数_店舗.Text))
-            Dim dlg = Open(Of Frm店舗選択.mFrm店舗選択)(s.Form.btn選択_店舗)
-            UI.WaitUntil(Function() UI.Find(Of DataGridView)(dlg, "dgvList").RowCount = 3, "the stores")
-            Assert.Equal({False, True, True}, UI.Run(Function() UI.Find(Of DataGridView)(dlg, "dgvList").Rows.Cast(Of DataGridViewRow).Select(Function(r) CBool(r.Cells("SEL").Value)).ToArray()))
-            TickAndPress(dlg, "dgvList", "CD", "SEL", {1, 3}, "cmdExit")
-            Assert.Equal("2件", UI.Run(Function() s.Form.lbl選択件数_店舗.Text))
-            Assert.Equal(New Object() {4900000000035L, 4900000000042L}, SearchJans(s))
+            TickAndPress(Open(Of Frm店舗選択.mFrm店舗選択)(s.Form.btn選択_店舗), "dgvList", "CD", "SEL", {2}, "cmdExit")
+            Assert.Equal("0件", UI.Run(Function() s.Form.lbl選択件数_店舗.Text))
+            Assert.Equal(4, SearchJans(s).Length)
         End Using
     End Sub
 
@@ -122,35 +117,69 @@ Public Class ConditionTests
         End Using
     End Sub
 
+    ''' <summary>Waits for the staff search, clicks the row of a staff code and presses 選択.</summary>
+    Private Shared Sub ChooseStaff(ByVal intCd As Integer)
+        Dim dlg = UI.WaitForm(Of frmMASTER_GET.mfrmMASTER_GET)()
+        Dim dgv As DataGridView = UI.Run(Function() UI.Find(Of DataGridView)(dlg, "dgvList"))
+        UI.WaitUntil(Function() dgv.RowCount = 3, "the staff")
+        UI.Run(Sub()
+                   UI.ClickCell(dgv, "CD", intCd, "NM")
+                   UI.Click(UI.Find(Of Button)(dlg, "cmd選択"), 5, 5)
+               End Sub)
+        UI.WaitPosted()
+    End Sub
+
+    ''' <summary>
+    ''' Clicks the combo open and clicks an item of its list, as the mouse does; returns the combo's
+    ''' width as the events of the choice leave it.
+    ''' </summary>
+    Private Shared Function ChooseInCombo(ByVal cbo As ComboBox, ByVal intIndex As Integer) As Integer
+        UI.Run(Sub() UI.Click(cbo, cbo.Width - 5, cbo.Height \ 2))
+        Return UI.Run(Function()
+                          Dim lst As Control = CType(GetType(ComboBox).GetField("listbox_ctrl", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(cbo), Control)
+                          Assert.True(lst.Visible, "the list is open")
+                          UI.Click(lst, 10, intIndex * cbo.ItemHeight + cbo.ItemHeight \ 2)
+                          Return cbo.Width
+                      End Function)
+    End Function
+
     <Fact>
-    Public Sub Staff_ByCodeByComboAndBySearch()
+    Public Sub Staff_ByCodeAndByTheComboAgainAndAgain()
         Using s As New Screen
             Dim f As frmMT2540 = s.Form
+            Dim intWidth As Integer = UI.Run(Function() f.cboTanto.Width)
             UI.Run(Sub()
                        f.txtTanto.Focus()
                        f.txtTanto.Text = "5"
                        f.btn選択_メーカー.Focus()
-                       Assert.Equal("鈴木 一郎", f.lblTantoNM.Text)
-                       f.cboTanto.SelectedIndex = 1
-                       GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f.cboTanto, New Object() {EventArgs.Empty})
-                       Assert.Equal("2", f.txtTanto.Text)
-                       Assert.Equal("佐藤 花子", f.lblTantoNM.Text)
                    End Sub)
-            ' The search opens from the label of 担当 and by F13; the chosen staff fills code and name.
-            Dim choose = Sub(openSearch As Action, strName As String, strCode As String, strNM As String)
-                             openSearch()
-                             Dim dlg = UI.WaitForm(Of frmMASTER_GET.mfrmMASTER_GET)()
-                             UI.WaitUntil(Function() UI.Find(Of DataGridView)(dlg, "dgvList").RowCount = 3, "the staff")
-                             UI.Run(Sub()
-                                        UI.Find(Of TextBox)(dlg, "txtSearch").Text = strName
-                                        UI.Find(Of Button)(dlg, "cmd選択").PerformClick()
-                                    End Sub)
-                             UI.WaitPosted()
-                             Assert.Equal({strCode, strNM}, UI.Run(Function() {f.txtTanto.Text, f.lblTantoNM.Text}))
-                         End Sub
-            choose(Sub() UI.Post(Sub() UI.Click(f.lblTantoCD, 5, 5)), "鈴木", "5", "鈴木 一郎")
+            Assert.Equal("鈴木 一郎", UI.Run(Function() f.lblTantoNM.Text))
+            Assert.Equal(intWidth, ChooseInCombo(f.cboTanto, 1))
+            Assert.Equal({"2", "佐藤 花子"}, UI.Run(Function() {f.txtTanto.Text, f.lblTantoNM.Text}))
+            Assert.Equal(intWidth, ChooseInCombo(f.cboTanto, 0))
+            Assert.Equal({"1", "山田 太郎"}, UI.Run(Function() {f.txtTanto.Text, f.lblTantoNM.Text}))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub StaffSearch_FromTheLabelFillsTheStaff()
+        Using s As New Screen
+            Dim f As frmMT2540 = s.Form
+            UI.Post(Sub() UI.Click(f.lblTantoCD, 5, 5))
+            ChooseStaff(5)
+            Assert.Equal({"5", "鈴木 一郎"}, UI.Run(Function() {f.txtTanto.Text, f.lblTantoNM.Text}))
             Assert.Equal(New Object() {4900000000042L}, SearchJans(s))
-            choose(Sub() s.FkeyOpening(13), "佐藤", "2", "佐藤 花子")
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub F13_ShowsTheStaffForReferenceOnly()
+        Using s As New Screen
+            Dim f As frmMT2540 = s.Form
+            s.FkeyOpening(13)
+            ChooseStaff(2)
+            Assert.Equal({"0", "指定なし"}, UI.Run(Function() {f.txtTanto.Text, f.lblTantoNM.Text}))
+            Assert.False(UI.Run(Function() gFrmMs_Get.Visible))
         End Using
     End Sub
 

@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Issue 3: F12 checks the conditions and runs the report query into gdtbMain and the grid. The
-''' figures of store 1 are those worked out by hand in shared/SQL.md §4.
+''' figures of store 1 are the ones its test data was worked out by hand for.
 ''' </summary>
 Public Class SearchTests
 
@@ -109,12 +109,17 @@ Public Class SearchTests
         End Using
     End Sub
 
+    ''' <summary>Hands a command line to the program's own parsing of it, as Load does.</summary>
+    Private Shared Sub CommandLine(ByVal s As Screen, ByVal strCommand As String)
+        UI.Run(Sub() GetType(frmMT2540).GetMethod("subＣｏｍｍａｎｄ項目定義変換処理", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(s.Form, New Object() {Split(strCommand, ",")}))
+    End Sub
+
     <Fact>
     Public Sub F12_WithCostHiddenByTheCommandLine()
         Using s As New Screen
-            gudtCommandData(1).mstrConnand = "1"
+            CommandLine(s, "1")
             Search(s, True, True)
-            gudtCommandData(1).mstrConnand = ""
+            CommandLine(s, "")
             Dim r As DataRow = Row(4900000000011L)
             Assert.Equal({0D, 0D, 14250D}, {r("DKIN"), r("ARARIEKI"), r("URIAGE_KINGAKU")})
         End Using
@@ -142,6 +147,26 @@ Public Class SearchTests
                 UI.WaitUntil(Function() f.ActiveControl Is c.Item3, c.Item3.Name)
             Next
             Assert.Equal(0, UI.Run(Function() gdtbMain.Rows.Count))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub F12_InAnImpossibleDateShowsTheBoxMessageAndSearchesNothing()
+        Using s As New Screen
+            Dim f As frmMT2540 = s.Form
+            UI.Run(Sub()
+                       f.txt指定日.Focus()
+                       f.txt指定日.Text = "2026/11/31"
+                   End Sub)
+            s.FkeyOpening(12)
+            Dim strMessage As String = UI.MessageText()
+            UI.WaitPosted()
+            Dim blnNothingSearched As Boolean = UI.Run(Function() f.Visible AndAlso gdtbMain.Rows.Count = 0)
+            ' The date corrected (before asserting, so that no closing meets the impossible date).
+            Search(s, True, True)
+            Assert.Equal("入力の日付が正しくありません", strMessage)
+            Assert.True(blnNothingSearched)
+            Assert.Equal(4, Keys("JAN").Length)
         End Using
     End Sub
 

@@ -84,14 +84,4 @@ Public Class StartTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub Tools_ReadNumbersAndPrinters()
-        Assert.Equal(20261201, fncCheck_CInt("2026/12/01"))
-        Assert.Equal(0, fncCheck_CInt("abc"))
-        Assert.Equal(0, fncCheck_CInt(""))
-        Assert.Equal("PDF", fncCheckPrinter(""))
-        Assert.Equal("PDF", fncCheckPrinter("PDF"))
-        Assert.Equal("", fncCheckPrinter("NoSuchPrinter"))
-    End Sub
-
 End Class

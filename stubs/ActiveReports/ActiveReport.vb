@@ -223,9 +223,7 @@ Namespace DataDynamics.ActiveReports
                     it.Text = t.Text
                     it.Alignment = t.Alignment : it.VerticalAlignment = t.VerticalAlignment
                     it.FontName = FontName : it.FontSize = t.FontSize : it.Bold = t.Bold
-                    Dim tb As TextBox = TryCast(t, TextBox)
-                    If t.Summary = PageSummary.PageNumber OrElse
-                       (t.Summary = PageSummary.PageCount AndAlso tb IsNot Nothing AndAlso tb.SummaryRunning = SummaryRunning.All) Then
+                    If t.Summary = PageSummary.PageNumber Then
                         it.Text = Pages.Count.ToString()
                     ElseIf t.Summary = PageSummary.PageCount Then
                         mPageCounts.Add(it)
@@ -423,7 +421,7 @@ Namespace DataDynamics.ActiveReports
 
     Public Class TextBox
         Inherits TextControl
-        ''' <summary>All on a PageCount box makes it a running count (the page number so far).</summary>
+        ''' <summary>Settable as the program does; no mode of the program lays a running count out.</summary>
         Public Property SummaryRunning As SummaryRunning
     End Class
 

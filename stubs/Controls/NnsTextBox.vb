@@ -57,17 +57,24 @@ Namespace NnsTextBox
         End Sub
 
         Protected Overrides Sub OnValidating(ByVal e As System.ComponentModel.CancelEventArgs)
+            If Not ExitCheck() Then e.Cancel = True
+            MyBase.OnValidating(e)
+        End Sub
+
+        ' The exit check, also run by the function-key panel before a key acts: False (after the
+        ' message, with the cursor kept in the box) when the box refuses its value.
+        Friend Function ExitCheck() As Boolean
             If NnsExitCheck AndAlso WelvolorTextBox.WelvolorTextBox.WelvolorExitCheckSh Then
                 If Text.Trim() = "" AndAlso NnsDefault <> "" Then Text = NnsDefault
                 If Not CheckValue() Then
                     MessageBox.Show(NnsMsg, "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                    e.Cancel = True
                     SelectAll()
                     BeginInvoke(New MethodInvoker(AddressOf FocusBack))
+                    Return False
                 End If
             End If
-            MyBase.OnValidating(e)
-        End Sub
+            Return True
+        End Function
 
         Private Sub FocusBack()
             Dim f As Form = FindForm()

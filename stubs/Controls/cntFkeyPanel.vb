@@ -113,8 +113,13 @@ Namespace cntFkeyPanel
             Fire(intKey)
         End Sub
 
+        ' As WinForms validates the box being left before a button's click, a key (pressed or
+        ' clicked) first runs the exit check of the form's active box (Mono's Form.Validate does
+        ' nothing): when the box refuses its value, and says so, the key does nothing.
         Private Sub Fire(ByVal intKey As Integer)
             If intKey < 1 OrElse intKey > 24 OrElse Not mcntFPintF_FUNC(intKey) Then Exit Sub
+            Dim box = TryCast(FindForm()?.ActiveControl, NnsTextBox.NnsTextBox)
+            If box IsNot Nothing AndAlso Not box.ExitCheck() Then Exit Sub
             RaiseEvent cntFkey_Down(intKey)
         End Sub
 

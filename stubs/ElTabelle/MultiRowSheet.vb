@@ -19,7 +19,6 @@ Namespace GrapeCity.Win.ElTabelle
         Private mWidthScale As Single = 1
         Private mDataSource As Object
         Private mView As DataView
-        Private mUnboundRows As Integer
         Private mFreezeColumns As Integer
         Private mTopBlock As Integer
         Private mHOffset As Integer
@@ -85,25 +84,19 @@ Namespace GrapeCity.Win.ElTabelle
                 mDataSource = value
                 mView = If(TypeOf value Is DataTable, CType(value, DataTable).DefaultView, TryCast(value, DataView))
                 If mView IsNot Nothing Then AddHandler mView.ListChanged, AddressOf OnListChanged
-                mUnboundRows = 0
                 mTopBlock = 0
                 UpdateLayout()
             End Set
         End Property
 
-        ' The number of record blocks shown. Setting 0 unbinds and empties the sheet; without a
-        ' DataSource another value gives that many empty blocks.
+        ' The number of record blocks shown. Setting 0 (the program sets no other value) unbinds and
+        ' empties the sheet.
         Public Property MaxMRows As Integer
             Get
-                Return If(mView IsNot Nothing, mView.Count, mUnboundRows)
+                Return If(mView IsNot Nothing, mView.Count, 0)
             End Get
             Set(value As Integer)
-                If value = 0 Then
-                    DataSource = Nothing
-                ElseIf mView Is Nothing Then
-                    mUnboundRows = value
-                    UpdateLayout()
-                End If
+                If value = 0 Then DataSource = Nothing
             End Set
         End Property
 
@@ -118,14 +111,7 @@ Namespace GrapeCity.Win.ElTabelle
         End Property
 
         ' The first block shown and the first scrolled column shown.
-        Public Property TopLeft As MPosition
-            Get
-                Dim c = mFreezeColumns
-                While c < ColumnCount - 1 AndAlso ColumnLeft(c + 1) <= FrozenWidth
-                    c += 1
-                End While
-                Return New MPosition(mTopBlock, 0, c)
-            End Get
+        Public WriteOnly Property TopLeft As MPosition
             Set(value As MPosition)
                 mTopBlock = Math.Max(0, value.MRow)
                 mHOffset = 0
@@ -369,11 +355,6 @@ Namespace GrapeCity.Win.ElTabelle
             If e.Button <> MouseButtons.Left OrElse e.Y >= HeaderHeight OrElse e.X >= mAvailW Then Return
             Dim c = ColumnAt(e.X)
             If c >= 0 Then RaiseEvent ColumnHeaderClick(Me, New ClickEventArgs(e.Y \ RowHeight, c))
-        End Sub
-
-        Protected Overrides Sub OnMouseWheel(e As MouseEventArgs)
-            MyBase.OnMouseWheel(e)
-            ScrollBlocks(-Math.Sign(e.Delta) * 3)
         End Sub
 
         Protected Overrides Function IsInputKey(keyData As Keys) As Boolean

@@ -14,7 +14,6 @@ Namespace GrapeCity.Win.ElTabelle
 
     <TypeConverter(GetType(TemplateDataConverter))>
     Public Class TemplateData
-        Public Property Text As String = ""
         ' (row, column)
         Public Property Cells As TemplateCell(,) = New TemplateCell(-1, -1) {}
         Public Property ColumnWidths As Integer() = New Integer() {}
@@ -23,7 +22,7 @@ Namespace GrapeCity.Win.ElTabelle
             Dim lines = text.Replace(vbCr, "").Split(ChrW(10)).Select(Function(l) l.Trim()).Where(Function(l) l <> "").ToList()
             Dim rows = lines.Select(Function(l) l.Split("|"c)).ToList()
             Dim columns = If(rows.Count = 0, 0, rows.Max(Function(r) r.Length))
-            Dim t As New TemplateData With {.Text = text}
+            Dim t As New TemplateData
             t.Cells = New TemplateCell(rows.Count - 1, columns - 1) {}
             t.ColumnWidths = New Integer(columns - 1) {}
             For r = 0 To rows.Count - 1
@@ -39,10 +38,6 @@ Namespace GrapeCity.Win.ElTabelle
                 Next
             Next
             Return t
-        End Function
-
-        Public Overrides Function ToString() As String
-            Return Text
         End Function
     End Class
 

@@ -47,7 +47,7 @@ Namespace Frm部門選択
                 saved = mudtBUMON_SET.Take(mintBumon_Max).Select(
                     Function(u) New Object() {u.intCd, u.strBNM, u.blnBSEL}).ToArray()
             End If
-            mpick.Open(If(mcnnMate, gobjcommDB.mcnnMate), gobjcommDB, mstr名称, mint部門選択,
+            mpick.Open(mcnnMate, gobjcommDB, mstr名称, mint部門選択,
                        Math.Max(mintBumon_S, mintGroup_S), Math.Min(mintBumon_E, mintGroup_E), saved)
         End Sub
 

@@ -44,7 +44,7 @@ Namespace Frm季節選択
                 saved = mudtKISETU_SET.Take(mintKisetu_Max).Select(
                     Function(u) New Object() {u.intCd, u.strNM, u.blnSEL}).ToArray()
             End If
-            mpick.Open(If(mcnnMate, gobjcommDB.mcnnMate), gobjcommDB, mstr名称, mint季節選択,
+            mpick.Open(mcnnMate, gobjcommDB, mstr名称, mint季節選択,
                        mintKisetu_S, mintKisetu_E, saved)
         End Sub
 

@@ -47,7 +47,7 @@ Namespace Frmメーカー選択
                 saved = mudtmaker_SET.Take(mintmaker_Max).Select(
                     Function(u) New Object() {u.intCd, u.strNM, u.blnSEL}).ToArray()
             End If
-            mpick.Open(If(mcnnMate, gobjcommDB.mcnnMate), gobjcommDB, mstr名称, mintメーカー選択,
+            mpick.Open(mcnnMate, gobjcommDB, mstr名称, mintメーカー選択,
                        Math.Max(mintmaker_S, mintGroup_S), Math.Min(mintmaker_E, mintGroup_E), saved)
         End Sub
 

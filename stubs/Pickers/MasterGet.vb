@@ -1,6 +1,6 @@
 ' Stand-in for the maker's master search dialog frmMASTER_GET.mfrmMASTER_GET: a modal list of the
-' codes and names of one master (14 = staff, TANTO) for a company, narrowed by a search box and by
-' up to two code ranges; a choice hands back its code and name.
+' codes and names of one master (14 = staff, TANTO) for a company; a choice hands back its code and
+' name. The range conditions are set by the program but always off for the staff master.
 Imports System.Data.OracleClient
 
 Namespace frmMASTER_GET
@@ -25,27 +25,19 @@ Namespace frmMASTER_GET
         Public mstrOutNM As String = ""
 
         Private Const mstrPGMID As String = "frmMASTER_GET"
-        ' Every row of the master (CD, NM), and the rows the search box lets through.
-        Private ReadOnly mdtbAll As New DataTable
-        Private ReadOnly mdtbView As New DataTable
+        ' The rows of the master (CD, NM).
+        Private ReadOnly mdtbList As New DataTable
 
         Private ReadOnly lblTITLE As New Label With {.Name = "lblTITLE", .Dock = DockStyle.Top, .Height = 32,
             .Font = New Font(SystemFonts.DefaultFont.FontFamily, 14.25!, FontStyle.Bold),
             .BackColor = Color.Blue, .ForeColor = Color.Yellow, .TextAlign = ContentAlignment.MiddleCenter}
-        Private ReadOnly lblCond1 As New Label With {.Name = "lblCond1", .Dock = DockStyle.Top, .Height = 25,
-            .TextAlign = ContentAlignment.MiddleLeft}
-        Private ReadOnly lblCond2 As New Label With {.Name = "lblCond2", .Dock = DockStyle.Top, .Height = 25,
-            .TextAlign = ContentAlignment.MiddleLeft}
-        Private WithEvents txtSearch As New TextBox With {.Name = "txtSearch", .Location = New Point(60, 6), .Width = 270}
         Private WithEvents dgvList As New DataGridView With {.Name = "dgvList", .Dock = DockStyle.Fill}
         Private WithEvents cmdExit As Button
         Private WithEvents cmd選択 As Button
 
         Public Sub New()
-            For Each dtb In {mdtbAll, mdtbView}
-                dtb.Columns.Add("CD", GetType(Long))
-                dtb.Columns.Add("NM", GetType(String))
-            Next
+            mdtbList.Columns.Add("CD", GetType(Long))
+            mdtbList.Columns.Add("NM", GetType(String))
             With dgvList
                 .AutoGenerateColumns = False
                 .AllowUserToAddRows = False
@@ -61,12 +53,8 @@ Namespace frmMASTER_GET
                 .Columns(0).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                 .Columns.Add(New DataGridViewTextBoxColumn With {.Name = "NM", .DataPropertyName = "NM", .HeaderText = "名称",
                     .AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill, .SortMode = DataGridViewColumnSortMode.NotSortable})
-                .DataSource = mdtbView
+                .DataSource = mdtbList
             End With
-
-            Dim pnlSearch As New Panel With {.Name = "pnlSearch", .Dock = DockStyle.Top, .Height = 32}
-            pnlSearch.Controls.Add(New Label With {.Text = "検索", .Location = New Point(6, 9), .AutoSize = True})
-            pnlSearch.Controls.Add(txtSearch)
 
             Dim pnlFoot As New Panel With {.Name = "pnlFoot", .Dock = DockStyle.Bottom, .Height = 60,
                 .BackColor = Color.FromArgb(192, 192, 255), .BorderStyle = BorderStyle.Fixed3D}
@@ -78,12 +66,9 @@ Namespace frmMASTER_GET
             FormBorderStyle = FormBorderStyle.Fixed3D
             StartPosition = FormStartPosition.CenterScreen
             KeyPreview = True
-            ' Docking runs from the last control added to the first; a hidden range line takes no room.
+            ' Docking runs from the last control added to the first.
             Controls.Add(dgvList)
             Controls.Add(pnlFoot)
-            Controls.Add(lblCond2)
-            Controls.Add(lblCond1)
-            Controls.Add(pnlSearch)
             Controls.Add(lblTITLE)
         End Sub
 
@@ -107,46 +92,22 @@ Namespace frmMASTER_GET
             Text = strTitle & "検索"
             lblTITLE.Text = strTitle & "検索"
             dgvList.Columns("NM").HeaderText = strTitle & "名称"
-            lblCond1.Visible = mblnInCond1_Flag
-            lblCond1.Text = "  " & mstrInCond1_Name & " : " & mlngInCond1_From & " ～ " & mlngInCond1_To
-            lblCond2.Visible = mblnInCond2_Flag
-            lblCond2.Text = "  " & mstrInCond2_Name & " : " & mlngInCond2_From & " ～ " & mlngInCond2_To
 
-            mdtbAll.Rows.Clear()
+            mdtbList.Rows.Clear()
             If strTable IsNot Nothing Then
-                Dim strSQL As String = "SELECT CD, COALESCE(NM, ' ') AS NM FROM " & strTable & " WHERE KAISYA = :KAISYA"
-                If mblnInCond1_Flag Then strSQL &= " AND CD BETWEEN :F1 AND :T1"
-                If mblnInCond2_Flag Then strSQL &= " AND CD BETWEEN :F2 AND :T2"
-                Dim cmd As New OracleCommand(strSQL & " ORDER BY CD", If(mcnnMate, mobjCmn.mcnnMate))
+                Dim cmd As New OracleCommand("SELECT CD, COALESCE(NM, ' ') AS NM FROM " & strTable & " WHERE KAISYA = :KAISYA ORDER BY CD", mcnnMate)
                 cmd.Parameters.AddWithValue("KAISYA", mintInKaisya)
-                cmd.Parameters.AddWithValue("F1", mlngInCond1_From)
-                cmd.Parameters.AddWithValue("T1", mlngInCond1_To)
-                cmd.Parameters.AddWithValue("F2", mlngInCond2_From)
-                cmd.Parameters.AddWithValue("T2", mlngInCond2_To)
                 Try
                     Using reader As OracleDataReader = cmd.ExecuteReader()
                         While reader.Read()
-                            mdtbAll.Rows.Add(CLng(reader("CD")), CStr(reader("NM")))
+                            mdtbList.Rows.Add(CLng(reader("CD")), CStr(reader("NM")))
                         End While
                     End Using
                 Catch ex As Exception
-                    If mobjCmn IsNot Nothing Then mobjCmn.psbログ出力ERR(mstrPGMID, cmd.CommandText, ex)
+                    mobjCmn.psbログ出力ERR(mstrPGMID, cmd.CommandText, ex)
                 End Try
             End If
-            If txtSearch.Text = "" Then subFilter() Else txtSearch.Text = ""
-            txtSearch.Focus()
-        End Sub
-
-        ''' <summary>Lists the rows whose code starts with, or whose name holds, the search text.</summary>
-        Private Sub subFilter()
-            Dim strKey As String = txtSearch.Text.Trim()
-            mdtbView.Rows.Clear()
-            For Each row As DataRow In mdtbAll.Rows
-                If strKey = "" OrElse CStr(row("CD")).StartsWith(strKey) OrElse
-                   CStr(row("NM")).IndexOf(strKey, StringComparison.OrdinalIgnoreCase) >= 0 Then
-                    mdtbView.Rows.Add(row.ItemArray)
-                End If
-            Next
+            dgvList.Focus()
         End Sub
 
         ''' <summary>Hands back the given row, or the current one (the first when none is current).</summary>
@@ -166,7 +127,7 @@ Namespace frmMASTER_GET
             DialogResult = DialogResult.Cancel
         End Sub
 
-        ' Enter and Esc are taken here, before the list or the search box acts on them.
+        ' Enter and Esc are taken here, before the list acts on them.
         Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
             Select Case keyData
                 Case Keys.Enter : subChoose() : Return True
@@ -177,14 +138,10 @@ Namespace frmMASTER_GET
 
         Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
             Select Case e.KeyCode
-                Case Keys.F1, Keys.Escape : subCancel() : e.Handled = True
-                Case Keys.F12, Keys.Enter : subChoose() : e.Handled = True
+                Case Keys.F1 : subCancel() : e.Handled = True
+                Case Keys.F12 : subChoose() : e.Handled = True
             End Select
             MyBase.OnKeyDown(e)
-        End Sub
-
-        Private Sub txtSearch_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles txtSearch.TextChanged
-            subFilter()
         End Sub
 
         Private Sub dgvList_CellDoubleClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles dgvList.CellDoubleClick

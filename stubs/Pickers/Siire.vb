@@ -47,7 +47,7 @@ Namespace Frm仕入先選択
                 saved = mudtSiire_SET.Take(mintSiire_Max).Select(
                     Function(u) New Object() {u.intCd, u.strNM, u.blnSEL}).ToArray()
             End If
-            mpick.Open(If(mcnnMate, gobjcommDB.mcnnMate), gobjcommDB, mstr名称, mint仕入先選択,
+            mpick.Open(mcnnMate, gobjcommDB, mstr名称, mint仕入先選択,
                        Math.Max(mintSiire_S, mintGroup_S), Math.Min(mintSiire_E, mintGroup_E), saved)
         End Sub
 

@@ -44,7 +44,7 @@ Namespace Frm店舗選択
                 saved = mudtTENPO_SET.Take(mintTenpo_Max).Select(
                     Function(u) New Object() {u.intCd, u.strTNM, u.blnTSEL}).ToArray()
             End If
-            mpick.Open(If(mcnnMate, gobjcommDB.mcnnMate), gobjcommDB, mstr名称, mint店舗選択,
+            mpick.Open(mcnnMate, gobjcommDB, mstr名称, mint店舗選択,
                        mintTenpo_S, mintTenpo_E, saved)
         End Sub
 

@@ -1,5 +1,5 @@
 -- Test data of MT2540 (company 1), loaded after db/schema.sql into mt2540_test.
--- Store 1 holds the hand-checked set of shared/SQL.md §4 (投入期間 2026/11/01-11/30, 指定日 2026/12/10);
+-- Store 1 holds a set whose figures were worked out by hand (投入期間 2026/11/01-11/30, 指定日 2026/12/10);
 -- stores 2 and 3 hold one product each, with other makers, suppliers, seasons, departments,
 -- staff, classes, report codes and item numbers, for the filters.
 
