@@ -28,7 +28,8 @@ Public Class mFrmRptPrint
         mrptOut.Run()
 
         If gintPrintType = 1 Then
-            'プレビュー
+            'プレビュー（ウィンドウマネージャーの無い画面では最大化されないので、その大きさ）
+            Me.Size = New Size(1200, 900)
             Me.WindowState = FormWindowState.Maximized
 
             cmdExit = New Button
