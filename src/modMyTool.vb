@@ -43,9 +43,8 @@ Module modMyTool
         If strText IsNot Nothing Then
             strWork = strText.Replace("/", "").Trim
         End If
-        If Integer.TryParse(strWork, intValue) = False Then
-            intValue = 0
-        End If
+        '数値でなければ TryParse が 0 を返す
+        Integer.TryParse(strWork, intValue)
         fncCheck_CInt = intValue
     End Function
 
