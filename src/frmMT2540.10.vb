@@ -391,6 +391,7 @@ Partial Public Class frmMT2540
         ' branches, rows from other stores on the same JAN and date would be read as well.
         strSQL &= strTENPO
         strSQL &= "        AND    syh.KAISYA        =   " & gintIni会社 & vbCrLf
+        strSQL &= "        AND    syh.CD            =   bhn.JAN                     " & vbCrLf
         ' With gintSyohnTenpoLock at 0, the SYOHN row is matched on the store of the price change.
         ' Otherwise only SYOHN rows stored under TENPO 0 are used.
         If gintSyohnTenpoLock = 0 Then

@@ -82,6 +82,7 @@ Partial Public Class frmMT2540
 
 				End If
 			End With
+			Frm品番選択.Dispose()
 			Frm品番選択 = Nothing
 
 		End If
@@ -162,11 +163,11 @@ Partial Public Class frmMT2540
 				' The group range is set only when field 5's flag is 1. When field 5's
 				' mintToTxtFlag is 0, the end equals the start, giving a single value.
 				If gudt項目Data(5).mintFlag = 1 Then
-					.mintGroup_S = gudt項目Data(6).mlngInitFrom
+					.mintGroup_S = gudt項目Data(5).mlngInitFrom
 					If gudt項目Data(5).mintToTxtFlag = 0 Then
-						.mintGroup_E = gudt項目Data(6).mlngInitFrom
+						.mintGroup_E = gudt項目Data(5).mlngInitFrom
 					Else
-						.mintGroup_E = gudt項目Data(6).mlngInitTo
+						.mintGroup_E = gudt項目Data(5).mlngInitTo
 					End If
 				End If
 				.mintBumon_S = gudt項目Data(6).mlngInitFrom

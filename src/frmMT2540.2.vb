@@ -229,14 +229,14 @@ Partial Public Class frmMT2540
                 .mstr名称 = Replace(Replace(gudt項目Data(8).mstrName, "*", ""), ":", "")
                 .mintmaker_Max = gudt検索条件.intmaker_Max
 
-                If gudt項目Data(8).mintFlag = 1 Then
+                If gudt項目Data(5).mintFlag = 1 Then
 
-                    .mintGroup_S = CInt(gudt項目Data(8).mlngInitFrom)
+                    .mintGroup_S = CInt(gudt項目Data(5).mlngInitFrom)
 
                     If gudt項目Data(5).mintToTxtFlag = 0 Then
-                        .mintGroup_E = CInt(gudt項目Data(8).mlngInitFrom)
+                        .mintGroup_E = CInt(gudt項目Data(5).mlngInitFrom)
                     Else
-                        .mintGroup_E = CInt(gudt項目Data(8).mlngInitTo)
+                        .mintGroup_E = CInt(gudt項目Data(5).mlngInitTo)
                     End If
 
                 End If
@@ -324,12 +324,12 @@ Partial Public Class frmMT2540
 
                 If gudt項目Data(5).mintFlag = 1 Then
 
-                    .mintGroup_S = CInt(gudt項目Data(7).mlngInitFrom)
+                    .mintGroup_S = CInt(gudt項目Data(5).mlngInitFrom)
 
                     If gudt項目Data(5).mintToTxtFlag = 0 Then
-                        .mintGroup_E = CInt(gudt項目Data(7).mlngInitFrom)
+                        .mintGroup_E = CInt(gudt項目Data(5).mlngInitFrom)
                     Else
-                        .mintGroup_E = CInt(gudt項目Data(7).mlngInitTo)
+                        .mintGroup_E = CInt(gudt項目Data(5).mlngInitTo)
                     End If
 
                 End If

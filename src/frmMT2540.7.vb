@@ -331,7 +331,9 @@ Partial Public Class frmMT2540
         '件数カウント
         intSEQ = 0
 
-        ' Rows are appended to gdtbMain; existing rows are kept.
+        ' Rows are appended to gdtbMain; existing rows are kept. The reader is closed in Finally,
+        ' also when a row fails to convert, so the connection is free for the next search.
+        Try
         While dtrData.Read()
 
             ' SEQ counts from 1 in query order, so it follows the ORDER BY above.
@@ -563,9 +565,11 @@ Partial Public Class frmMT2540
 
         End While   'テーブルのレコードの終わりまで来たらループを抜ける
 
+        Finally
 		If Not dtrData Is Nothing Then
 			dtrData.Close()
 		End If
+        End Try
 
 
 	End Function

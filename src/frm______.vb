@@ -119,6 +119,8 @@ Public Class mFrmレポート選択
                 MessageBox.Show(strMsg, "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Return False
             End If
+            ' A line of commas and spaces alone is empty once normalised, and takes no slot either.
+            If strLineBuf = "" Then Continue For
 
             'データ設定
             ReDim Preserve mstrReportCode(intCount)

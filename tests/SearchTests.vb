@@ -56,6 +56,11 @@ Public Class SearchTests
             AssertWeeks(r28, "_ZAIKO", 6, 8, 8, 8)
             Assert.Equal(1000D, r28("TOSYO_UKIN"))
             Assert.True(IsDBNull(r28("BAIHENBI")))
+            ' A price change dated before the product's own introduction is none of its own, even
+            ' where another product of the store was introduced before it.
+            Dim r42 As DataRow = Row(4900000000042L)
+            Assert.Equal(3000D, r42("TOSYO_UKIN"))
+            Assert.True(IsDBNull(r42("BAIHENBI")))
             ' The grid shows the rows in blocks of four lines, first the product code, name and figures.
             UI.Run(Sub()
                        Dim g = s.Form.mrsMEISAI

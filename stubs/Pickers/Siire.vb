@@ -21,7 +21,7 @@ Namespace Frm仕入先選択
         Public mint仕入先選択 As Integer
         Public mintSiire_S As Integer = 0
         Public mintSiire_E As Integer = 999999999
-        ' A group range, when the caller sets it, narrows the code range.
+        ' The group (分類) range of field 5. The masters here carry no 分類, so it is not applied.
         Public mintGroup_S As Integer = 0
         Public mintGroup_E As Integer = Integer.MaxValue
         ''' <summary>
@@ -48,7 +48,7 @@ Namespace Frm仕入先選択
                     Function(u) New Object() {u.intCd, u.strNM, u.blnSEL}).ToArray()
             End If
             mpick.Open(mcnnMate, gobjcommDB, mstr名称, mint仕入先選択,
-                       Math.Max(mintSiire_S, mintGroup_S), Math.Min(mintSiire_E, mintGroup_E), saved)
+                       mintSiire_S, mintSiire_E, saved)
         End Sub
 
         Private Sub mpick_Chosen(ByVal rows As DataTable) Handles mpick.Chosen

@@ -1,7 +1,8 @@
 -- Test data of MT2540 (company 1), loaded after db/schema.sql into mt2540_test.
 -- Store 1 holds a set whose figures were worked out by hand (投入期間 2026/11/01-11/30, 指定日 2026/12/10);
 -- stores 2 and 3 hold one product each, with other makers, suppliers, seasons, departments,
--- staff, classes, report codes and item numbers, for the filters.
+-- staff, classes, report codes and item numbers, for the filters. Store 3 also holds an older
+-- colour of its product, introduced before the 投入期間, and a price change dated between the two.
 
 INSERT INTO systm (kaisya, hasu, hajime, sime) VALUES (1, 0, 4, 31);
 
@@ -34,7 +35,8 @@ INSERT INTO syohn (kaisya, tenpo, cd, ssdate, hinban, nm, dkin, ukin, colono, si
     (1, 1, 4900000000011, 20261105, 'A100', 'Tee', 600, 1000, 3, 2, 10, 20, 100, 3, 1, 1, 10),
     (1, 1, 4900000000028, 20261105, 'A100', 'Tee', 600, 1000, 4, 0, 10, 20, 100, 3, 1, 1, 10),
     (1, 2, 4900000000035, 20261110, 'B200', 'Border', 1000, 2000, 4, 2, 20, 21, 200, 4, 2, 2, 55),
-    (1, 3, 4900000000042, 20261115, 'D400', 'Parka', 1500, 3000, 3, 2, 30, 22, 300, 1, 5, 3, 70);
+    (1, 3, 4900000000042, 20261115, 'D400', 'Parka', 1500, 3000, 3, 2, 30, 22, 300, 1, 5, 3, 70),
+    (1, 3, 4900000000059, 20261020, 'D400', 'Parka', 1500, 3000, 4, 2, 30, 22, 300, 1, 5, 3, 70);
 
 INSERT INTO sitzm (kaisya, tenpo, jan, s_date, deldate, kubn, kosu, dkei, ukei, maker, siire, kisetu, bumon, hinban)
 SELECT 1, v.tenpo, v.jan, v.s_date, 0, 1, v.kosu, dkin * v.kosu, ukin * v.kosu, maker, siire, kisetu, bumon, hinban
@@ -54,4 +56,4 @@ SELECT 1, v.tenpo, v.jan, v.s_date, 0, 1, v.kosu, dkin * v.kosu, (ukin - 50) * v
   JOIN syohn ON syohn.kaisya = 1 AND syohn.tenpo = v.tenpo AND syohn.cd = v.jan;
 
 INSERT INTO baihen_zaihyo (kaisya, tenpo, jan, s_date, tekiyo_flag, old_ukin, ukin)
-VALUES (1, 1, 4900000000011, 20261201, 1, 1000, 800);
+VALUES (1, 1, 4900000000011, 20261201, 1, 1000, 800), (1, 3, 4900000000042, 20261112, 1, 3000, 2500);
