@@ -15,7 +15,6 @@ Partial Public Class frmMT2540
 	'【名称】frmMT2540.Sub品番自由選択
 	'【機能】品番自由選択画面を呼び出し
 	'【備考】
-	'[TAG][NO.1]
 	Public Sub Sub品番自由選択()
 
 		'** 変数定義 **
@@ -30,7 +29,7 @@ Partial Public Class frmMT2540
 			With Frm品番選択
 				' Asterisks and colons are stripped from the field caption before it becomes the
 				' picker title.
-				.mstr名称 = Replace(Replace(gudt項目Data(16).mstrName, "*", ""), ":", "") ' [TAG][NO.2]
+				.mstr名称 = Replace(Replace(gudt項目Data(16).mstrName, "*", ""), ":", "")
 				.mintBumon_Max = gudt検索条件.intHinban_Max
 				.mintGroup_Max = gudt検索条件.intGroup_Max
 				.mudtBUMON_SET = gudt検索条件.udtBUMON_SET
@@ -92,7 +91,6 @@ Partial Public Class frmMT2540
 	'【名称】frmMT2540.Sub店舗自由選択
 	'【機能】店舗自由選択画面を呼び出し
 	'【備考】
-	'[TAG][NO.1]
 	Public Sub Sub店舗自由選択()
 
 		'** 変数定義 **
@@ -102,7 +100,7 @@ Partial Public Class frmMT2540
 		With gFrm店舗選択
 			.gobjcommDB = gobjCommDB
 			.mint店舗選択 = gudt項目Data(1).mintFlag
-			.mstr名称 = Replace(Replace(gudt項目Data(1).mstrName, "*", ""), ":", "") ' [TAG][NO.2]
+			.mstr名称 = Replace(Replace(gudt項目Data(1).mstrName, "*", ""), ":", "")
 			.mintTenpo_S = gudt項目Data(1).mlngInitFrom
 			.mintTenpo_E = gudt項目Data(1).mlngInitTo
 			.mintTenpo_Max = gudt検索条件.intTenpo_Max
@@ -138,7 +136,6 @@ Partial Public Class frmMT2540
 	'【名称】frmMT2540.Sub店舗１自由選択
 	'【機能】店舗自由選択画面を呼び出し
 	'【備考】
-	'[TAG][NO.1]
 	Public Sub Sub店舗１自由選択()
 	End Sub
 
@@ -146,7 +143,6 @@ Partial Public Class frmMT2540
 	'【名称】frmMT2540.Sub部門自由選択
 	'【機能】部門自由選択画面を呼び出し
 	'【備考】
-	'[TAG][NO.1]
 	Public Sub Sub部門自由選択()
 
 		Dim frm As Frm部門選択.mFrm部門選択
@@ -158,7 +154,7 @@ Partial Public Class frmMT2540
 			With frm
 				.gobjcommDB = gobjCommDB
 				.mint部門選択 = gudt項目Data(6).mintFlag
-				.mstr名称 = Replace(Replace(gudt項目Data(6).mstrName, "*", ""), ":", "") ' [TAG][NO.2]
+				.mstr名称 = Replace(Replace(gudt項目Data(6).mstrName, "*", ""), ":", "")
 				.mintBumon_Max = gudt検索条件.intBumon_Max
 				' The group range is set only when field 5's flag is 1. When field 5's
 				' mintToTxtFlag is 0, the end equals the start, giving a single value.
@@ -202,7 +198,6 @@ Partial Public Class frmMT2540
 	'【名称】frmMT2540.fncPDFFile_Out
 	'【機能】PDFファイルの書き出し
 	'【備考】
-	'[TAG][NO.1]
 	Private Function fncPDFFile_Out() As Integer
 
 		'** 変数定義 **
