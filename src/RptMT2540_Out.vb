@@ -51,31 +51,31 @@ Public Class RptMT2540_Out
         End If
 
         '出力基準の設定
-        Me.lbl出力基準.Text = gudtラジオボックス項目Data(1).mstrGbxNm.Trim
+        Me.lbl出力基準.Text = gudtラジオボックス項目Data(C_ラジオ1).mstrGbxNm.Trim
         ' If neither flag is set, the text from the layout is kept. The same holds for the output
         ' unit below.
         If gudt検索条件.bln指定日基準 = True Then
-            Me.txt出力基準.Text = gudtラジオボックス項目Data(1).mstrchkNm1.Trim
+            Me.txt出力基準.Text = gudtラジオボックス項目Data(C_ラジオ1).mstrchkNm1.Trim
         ElseIf gudt検索条件.bln投入日基準 = True Then
-            Me.txt出力基準.Text = gudtラジオボックス項目Data(1).mstrchkNm2.Trim
+            Me.txt出力基準.Text = gudtラジオボックス項目Data(C_ラジオ1).mstrchkNm2.Trim
         End If
 
         '出力単位の設定
-        Me.lbl出力単位.Text = gudtラジオボックス項目Data(2).mstrGbxNm.Trim
+        Me.lbl出力単位.Text = gudtラジオボックス項目Data(C_ラジオ2).mstrGbxNm.Trim
         If gudt検索条件.bln商品コード単位 = True Then
-            Me.txt出力単位.Text = gudtラジオボックス項目Data(2).mstrchkNm1.Trim
+            Me.txt出力単位.Text = gudtラジオボックス項目Data(C_ラジオ2).mstrchkNm1.Trim
         ElseIf gudt検索条件.bln品番単位 = True Then
-            Me.txt出力単位.Text = gudtラジオボックス項目Data(2).mstrchkNm2.Trim
+            Me.txt出力単位.Text = gudtラジオボックス項目Data(C_ラジオ2).mstrchkNm2.Trim
 
         End If
 
         '指定日の設定
-        Me.lbl指定日.Text = Replace(gudt項目Data(3).mstrName.Trim, "*", "")
+        Me.lbl指定日.Text = Replace(gudt項目Data(C_日付).mstrName.Trim, "*", "")
         ' int指定日 is an 8 digit number shown with slashes, e.g. 12345678 prints "1234/56/78".
         Me.txt指定日.Text = Format(gudt検索条件.int指定日, "0000/00/00")
 
         '投入期間
-        Me.lbl投入期間.Text = Replace(gudt項目Data(20).mstrName.Trim, "*", "")
+        Me.lbl投入期間.Text = Replace(gudt項目Data(C_年月日).mstrName.Trim, "*", "")
         Me.txt投入期間.Text = Format(gudt検索条件.int投入期間_F, "0000/00/00") + " ～ " + Format(gudt検索条件.int投入期間_T, "0000/00/00")
 
         i = 0

@@ -595,7 +595,7 @@ Partial Public Class frmMT2540
     ''' back, so the next opening starts from it. On cancel nothing in gudt検索条件 is reassigned.
     ''' </summary>
     Public Sub Subクラス自由選択()
-        If (gudt項目Data(12).mintFlag = 10) Or (gudt項目Data(12).mintFlag = 11) Then
+        If (gudt項目Data(C_クラス).mintFlag = 10) Or (gudt項目Data(C_クラス).mintFlag = 11) Then
 
             'クラス定義
             Dim mFrmクラス As mFrmクラス選択
@@ -607,12 +607,12 @@ Partial Public Class frmMT2540
 
             With mFrmクラス
                 '項目名引渡し
-                .mstr名称 = Replace(Replace(gudt項目Data(12).mstrName, "*", ""), ":", "")
+                .mstr名称 = Replace(Replace(gudt項目Data(C_クラス).mstrName, "*", ""), ":", "")
 
                 .mintClass_Max = gudt検索条件.intClass_Max
                 .mudtClass_SET = gudt検索条件.udtClass_SET
-                .mintClass_S = gudt項目Data(12).mlngInitFrom
-                .mintClass_E = gudt項目Data(12).mlngInitTo
+                .mintClass_S = gudt項目Data(C_クラス).mlngInitFrom
+                .mintClass_E = gudt項目Data(C_クラス).mlngInitTo
 
                 .ShowDialog()
                 If .mblnOutFlag = True Then
@@ -657,14 +657,14 @@ Partial Public Class frmMT2540
     ''' dialog's item count. On cancel neither is reassigned.
     ''' </summary>
     Public Sub Subレポート自由選択()
-        If (gudt項目Data(14).mintFlag = 10) Or (gudt項目Data(14).mintFlag = 11) Then
+        If (gudt項目Data(C_レポート).mintFlag = 10) Or (gudt項目Data(C_レポート).mintFlag = 11) Then
 
             Dim mFrmReport As mFrmレポート選択
             mFrmReport = New mFrmレポート選択
 
             With mFrmReport
                 '項目名引渡し
-                .mstr名称 = Replace(Replace(gudt項目Data(14).mstrName, "*", ""), ":", "")
+                .mstr名称 = Replace(Replace(gudt項目Data(C_レポート).mstrName, "*", ""), ":", "")
 
                 ' The current codes are passed in, so the dialog opens with the previous choice.
                 .mstrReportCode = gudt検索条件.strReportCode

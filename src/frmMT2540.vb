@@ -212,144 +212,144 @@ Partial Public Class frmMT2540
 
         '店舗
         strData = Split(mXml画面定義.Xml店舗, ",")
-        Call sub各項目定義変換処理(strData, 1)
+        Call sub各項目定義変換処理(strData, C_店舗)
 
         '基準年月
         strData = Split(mXml画面定義.Xml年月, ",")
-        Call sub各項目定義変換処理(strData, 2)
+        Call sub各項目定義変換処理(strData, C_年月)
 
         '指定日
         strData = Split(mXml画面定義.Xml日付, ",")
-        Call sub各項目定義変換処理(strData, 3)
+        Call sub各項目定義変換処理(strData, C_日付)
 
         '大分類
         strData = Split(mXml画面定義.Xml大分類, ",")
-        Call sub各項目定義変換処理(strData, 4)
+        Call sub各項目定義変換処理(strData, C_大分)
 
         '分類
         strData = Split(mXml画面定義.Xml分類, ",")
-        Call sub各項目定義変換処理(strData, 5)
+        Call sub各項目定義変換処理(strData, C_分類)
 
         '部門
         strData = Split(mXml画面定義.Xml部門, ",")
-        Call sub各項目定義変換処理(strData, 6)
+        Call sub各項目定義変換処理(strData, C_部門)
 
         '仕入先
         strData = Split(mXml画面定義.Xml仕入先, ",")
-        Call sub各項目定義変換処理(strData, 7)
+        Call sub各項目定義変換処理(strData, C_仕入先)
 
         'メーカー
         strData = Split(mXml画面定義.Xmlメーカー, ",")
-        Call sub各項目定義変換処理(strData, 8)
+        Call sub各項目定義変換処理(strData, C_メーカー)
 
         '商品
         strData = Split(mXml画面定義.Xml商品, ",")
-        Call sub各項目定義変換処理(strData, 9)
+        Call sub各項目定義変換処理(strData, C_商品)
 
         '得意先
         strData = Split(mXml画面定義.Xml得意先, ",")
-        Call sub各項目定義変換処理(strData, 10)
+        Call sub各項目定義変換処理(strData, C_得意先)
 
         '担当者
         strData = Split(mXml画面定義.Xml担当者, ",")
-        Call sub各項目定義変換処理(strData, 11)
+        Call sub各項目定義変換処理(strData, C_担当者)
 
         'クラス
         strData = Split(mXml画面定義.Xmlクラス, ",")
-        Call sub各項目定義変換処理(strData, 12)
+        Call sub各項目定義変換処理(strData, C_クラス)
 
         '委託
         strData = Split(mXml画面定義.Xml委託, ",")
-        Call sub各項目定義変換処理(strData, 13)
+        Call sub各項目定義変換処理(strData, C_委託)
 
         'レポート
         strData = Split(mXml画面定義.Xmlレポート, ",")
-        Call sub各項目定義変換処理(strData, 14)
+        Call sub各項目定義変換処理(strData, C_レポート)
 
         'レジNo
         strData = Split(mXml画面定義.Xmlレジ, ",")
-        Call sub各項目定義変換処理(strData, 15)
+        Call sub各項目定義変換処理(strData, C_レジ)
 
         '品番単位
         strData = Split(mXml画面定義.Xml品番, ",")
-        Call sub各項目定義変換処理(strData, 16)
+        Call sub各項目定義変換処理(strData, C_品番)
 
         'カラー
         strData = Split(mXml画面定義.Xmlカラー, ",")
-        Call sub各項目定義変換処理(strData, 17)
+        Call sub各項目定義変換処理(strData, C_カラー)
 
         'サイズ
         strData = Split(mXml画面定義.Xmlサイズ, ",")
-        Call sub各項目定義変換処理(strData, 18)
+        Call sub各項目定義変換処理(strData, C_サイズ)
 
         '季節
         strData = Split(mXml画面定義.Xml季節, ",")
-        Call sub各項目定義変換処理(strData, 19)
+        Call sub各項目定義変換処理(strData, C_季節)
 
         '年月日
         strData = Split(mXml画面定義.Xml年月日, ",")
-        Call sub各項目定義変換処理(strData, 20)
+        Call sub各項目定義変換処理(strData, C_年月日)
 
         '年月日２
         strData = Split(mXml画面定義.Xml年月日２, ",")
-        Call sub各項目定義変換処理(strData, 21)
+        Call sub各項目定義変換処理(strData, C_年月日２)
 
         '年月日３
         strData = Split(mXml画面定義.Xml年月日３, ",")
-        Call sub各項目定義変換処理(strData, 22)
+        Call sub各項目定義変換処理(strData, C_年月日３)
 
         '年月日４
         strData = Split(mXml画面定義.Xml年月日４, ",")
-        Call sub各項目定義変換処理(strData, 23)
+        Call sub各項目定義変換処理(strData, C_年月日４)
 
         '年月日５
         strData = Split(mXml画面定義.Xml年月日５, ",")
-        Call sub各項目定義変換処理(strData, 24)
+        Call sub各項目定義変換処理(strData, C_年月日５)
 
         '店舗１
         strData = Split(mXml画面定義.Xml店舗１, ",")
         ' Items 25 and 26 are not filled here. The Key column of 店舗１ and テンダー (027, 028) matches
         ' the index passed, as it does for items 1 to 24.
-        Call sub各項目定義変換処理(strData, 27)
+        Call sub各項目定義変換処理(strData, C_店舗１)
 
         'ﾃﾝﾀﾞｰ
         strData = Split(mXml画面定義.Xmlテンダー, ",")
-        Call sub各項目定義変換処理(strData, 28)
+        Call sub各項目定義変換処理(strData, C_テンダー)
 
         'チェックボックス
         strData = Split(mXml画面定義.Xmlチェック1, ",")
         ' Check box definitions are converted into slots 1 and 2 in the order of their XML fields.
-        Call subチェックボックス定義変換処理(strData, 1)
+        Call subチェックボックス定義変換処理(strData, C_チェック1)
         strData = Split(mXml画面定義.Xmlチェック2, ",")
-        Call subチェックボックス定義変換処理(strData, 2)
+        Call subチェックボックス定義変換処理(strData, C_チェック2)
 
         'ラジオボックス
         strData = Split(mXml画面定義.Xmlラジオ1, ",")
         ' Radio definitions 1 to 3 go into slots with the same numbers. The first field of each
         ' string is kept with its padding, for example "  Use  ".
-        Call subラジオボックス定義変換処理(strData, 1)
+        Call subラジオボックス定義変換処理(strData, C_ラジオ1)
         strData = Split(mXml画面定義.Xmlラジオ2, ",")
-        Call subラジオボックス定義変換処理(strData, 2)
+        Call subラジオボックス定義変換処理(strData, C_ラジオ2)
         strData = Split(mXml画面定義.Xmlラジオ3, ",")
-        Call subラジオボックス定義変換処理(strData, 3)
+        Call subラジオボックス定義変換処理(strData, C_ラジオ3)
 
         '帳票ヘッダー項目
         'A.商品コード単位
         strData = Split(mXml画面定義.Xml帳票ヘッダーA, ",")
         ' Header sets A to D go into slots 1 to 4.
-        Call sub帳票ヘッダー項目定義変換処理(strData, 1)
+        Call sub帳票ヘッダー項目定義変換処理(strData, C_ヘッダー1)
 
         'B.商品単位
         strData = Split(mXml画面定義.Xml帳票ヘッダーB, ",")
-        Call sub帳票ヘッダー項目定義変換処理(strData, 2)
+        Call sub帳票ヘッダー項目定義変換処理(strData, C_ヘッダー2)
 
         'C.商品明細
         strData = Split(mXml画面定義.Xml帳票ヘッダーC, ",")
-        Call sub帳票ヘッダー項目定義変換処理(strData, 3)
+        Call sub帳票ヘッダー項目定義変換処理(strData, C_ヘッダー3)
 
         'D.空白明細
         strData = Split(mXml画面定義.Xml帳票ヘッダーD, ",")
-        Call sub帳票ヘッダー項目定義変換処理(strData, 4)
+        Call sub帳票ヘッダー項目定義変換処理(strData, C_ヘッダー4)
 
         'プリンタ初期値
         gstrPrinterNm = mXml画面定義.Xmlプリンター

@@ -105,7 +105,7 @@ Partial Public Class frmMT2540
 
 
             ' Only keys 1 to 24 are copied, so the caller's array must reach index 24.
-            For intLp = 1 To 24
+            For intLp = 1 To C_MAX_Fkey
                 blnFkeyUse(intLp) = .mcntFPintF_FUNC(intLp)
             Next
 
@@ -145,48 +145,48 @@ Partial Public Class frmMT2540
 
         '項目名の設定
         With Me
-            .lbl出力基準.Text = gudtラジオボックス項目Data(1).mstrGbxNm.Trim
-            .rbn_指定日.Text = gudtラジオボックス項目Data(1).mstrchkNm1.Trim
-            .rbn_投入日.Text = gudtラジオボックス項目Data(1).mstrchkNm2.Trim
+            .lbl出力基準.Text = gudtラジオボックス項目Data(C_ラジオ1).mstrGbxNm.Trim
+            .rbn_指定日.Text = gudtラジオボックス項目Data(C_ラジオ1).mstrchkNm1.Trim
+            .rbn_投入日.Text = gudtラジオボックス項目Data(C_ラジオ1).mstrchkNm2.Trim
 
-            .lbl指定日.Text = gudt項目Data(3).mstrName.Trim
-            .lbl開始週.Text = gudt項目Data(15).mstrName.Trim
-            .lbl出力単位.Text = gudtラジオボックス項目Data(2).mstrGbxNm.Trim
-            .rbn_商品コード.Text = gudtラジオボックス項目Data(2).mstrchkNm1.Trim
-            .rbn_品番.Text = gudtラジオボックス項目Data(2).mstrchkNm2.Trim
-            .lbl投入期間.Text = gudt項目Data(20).mstrName.Trim
-            .lbl店舗.Text = gudt項目Data(1).mstrName.Trim
-            .lblTantoCD.Text = gudt項目Data(11).mstrName.Trim
-            .lblメーカー.Text = gudt項目Data(8).mstrName.Trim
-            .lbl仕入先.Text = gudt項目Data(7).mstrName.Trim
-            .lblクラス.Text = gudt項目Data(12).mstrName.Trim
-            .lblレポート.Text = gudt項目Data(14).mstrName.Trim
-            .lblシーズン.Text = gudt項目Data(19).mstrName.Trim
-            .lbl部門.Text = gudt項目Data(6).mstrName.Trim
-            .lbl品番.Text = gudt項目Data(16).mstrName.Trim
+            .lbl指定日.Text = gudt項目Data(C_日付).mstrName.Trim
+            .lbl開始週.Text = gudt項目Data(C_レジ).mstrName.Trim
+            .lbl出力単位.Text = gudtラジオボックス項目Data(C_ラジオ2).mstrGbxNm.Trim
+            .rbn_商品コード.Text = gudtラジオボックス項目Data(C_ラジオ2).mstrchkNm1.Trim
+            .rbn_品番.Text = gudtラジオボックス項目Data(C_ラジオ2).mstrchkNm2.Trim
+            .lbl投入期間.Text = gudt項目Data(C_年月日).mstrName.Trim
+            .lbl店舗.Text = gudt項目Data(C_店舗).mstrName.Trim
+            .lblTantoCD.Text = gudt項目Data(C_担当者).mstrName.Trim
+            .lblメーカー.Text = gudt項目Data(C_メーカー).mstrName.Trim
+            .lbl仕入先.Text = gudt項目Data(C_仕入先).mstrName.Trim
+            .lblクラス.Text = gudt項目Data(C_クラス).mstrName.Trim
+            .lblレポート.Text = gudt項目Data(C_レポート).mstrName.Trim
+            .lblシーズン.Text = gudt項目Data(C_季節).mstrName.Trim
+            .lbl部門.Text = gudt項目Data(C_部門).mstrName.Trim
+            .lbl品番.Text = gudt項目Data(C_品番).mstrName.Trim
 
         End With
 
         'プロパティのセット
         With Me
             ' Each Tag is the index into gudt項目Data of the same item whose name was given to its
-            ' label above. For example, the reference date uses 3 for both the label and the text
+            ' label above. For example, the reference date uses C_日付 for both the label and the text
             ' box.
-            .txt指定日.Tag = 3
-            .txt開始週.Tag = 15
-            .txt投入期間_F.Tag = 20
-            .txt投入期間_T.Tag = 20
-            .txtTanto.Tag = 11
+            .txt指定日.Tag = C_日付
+            .txt開始週.Tag = C_レジ
+            .txt投入期間_F.Tag = C_年月日
+            .txt投入期間_T.Tag = C_年月日
+            .txtTanto.Tag = C_担当者
 
             '項目選択ボタンのタグ設定
-            .btn選択_店舗.Tag = 1
-            .btn選択_メーカー.Tag = 8
-            .btn選択_仕入先.Tag = 7
-            .btn選択_クラス.Tag = 12
-            .btn選択_レポート.Tag = 14
-            .btn選択_シーズン.Tag = 19
-            .btn選択_部門.Tag = 6
-            .btn選択_品番.Tag = 16
+            .btn選択_店舗.Tag = C_店舗
+            .btn選択_メーカー.Tag = C_メーカー
+            .btn選択_仕入先.Tag = C_仕入先
+            .btn選択_クラス.Tag = C_クラス
+            .btn選択_レポート.Tag = C_レポート
+            .btn選択_シーズン.Tag = C_季節
+            .btn選択_部門.Tag = C_部門
+            .btn選択_品番.Tag = C_品番
         End With
 
         '担当者（コンボ）

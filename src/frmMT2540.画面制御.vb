@@ -31,8 +31,8 @@ Partial Public Class frmMT2540
     ''' <summary>
     ''' Indexes 1 to 24 match the function keys, and index 0 is unused.
     ''' </summary>
-    Private mblnFkeyUse(24) As Boolean
-    Private mctrlKey(99) As Control
+    Private mblnFkeyUse(C_MAX_Fkey) As Boolean
+    Private mctrlKey(C_MAX_項目) As Control
     Private mblnDoubleAction As Boolean = False
 
     'TABオーダー設定用
@@ -230,7 +230,7 @@ Partial Public Class frmMT2540
         '************************************************
         Dim intI As Integer
 
-        For intI = 1 To 24
+        For intI = 1 To C_MAX_Fkey
             CntFP.mcntFPintF_FUNC(intI) = mblnFkeyUse(intI)
         Next
         CntFP.cntsubFP_Disp(1)
@@ -247,11 +247,11 @@ Partial Public Class frmMT2540
 
         ' Only the listed keys are set here, and none is ever set back to False. F17 (settings
         ' screen) stays disabled in ASP mode.
-        For intI = 1 To 24
+        For intI = 1 To C_MAX_Fkey
             Select Case intI
-                Case 1, 3, 5, 6, 7, 8, 12, 13
+                Case C_F終了, C_F中止, C_F印刷, C_F即印刷, C_FＰＤＦ, C_FＣＳＶ, C_F実行, C_F担当
                     mblnFkeyUse(intI) = True
-                Case 17
+                Case C_F設定
                     mblnFkeyUse(intI) = Not mblnModeASP
             End Select
         Next
@@ -278,18 +278,18 @@ Partial Public Class frmMT2540
             rbn_指定日.Checked = True
             ' Unlisted numbers in 1 to 99 do nothing. Each listed case resets one field together
             ' with its selection count.
-            For intI = 1 To 99
+            For intI = 1 To C_MAX_項目
 
                 mblnChk_Cancel = True
                 Select Case intI
-                    Case 3
+                    Case C_日付
                         txt指定日.Text = Format(Today, "yyyy/MM/dd")
-                    Case 15
+                    Case C_レジ
                         ' Reference-date mode always starts from week 1 with the start week
                         ' locked. rbn_指定日_CheckedChanged unlocks it for the intake-period mode.
                         txt開始週.Text = "1"
                         txt開始週.Enabled = False
-                    Case 20
+                    Case C_年月日
                         ' This gives the first day of the current month. The yyyyMMdd number is
                         ' divided by 100 and truncated to drop the day, then multiplied by 100
                         ' with 1 added to set day 01. For example, ...0517 becomes ...0501. The
@@ -297,41 +297,41 @@ Partial Public Class frmMT2540
                         txt投入期間_F.Text = Format(CDate(Format(Int(CInt(Format(Today, "yyyyMMdd")) / 100) * 100 + 1, "0000/00/00")), "yyyy/MM/dd")
                         txt投入期間_T.Text = Format(Today, "yyyy/MM/dd")
 
-                    Case 11
+                    Case C_担当者
                         txtTanto.Text = "0"
                         lblTantoNM.Text = "指定なし"
 
-                    Case 1
+                    Case C_店舗
                         gudt検索条件.strTENPO_CD = ""
                         gudt検索条件.strTENPO_NM = ""
                         lbl選択件数_店舗.Text = "0件"
-                    Case 8
+                    Case C_メーカー
                         gudt検索条件.strMAKER_CD = ""
                         gudt検索条件.strMAKER_NM = ""
                         lbl選択件数_メーカー.Text = "0件"
-                    Case 7
+                    Case C_仕入先
                         gudt検索条件.strSIIRE_CD = ""
                         gudt検索条件.strSIIRE_NM = ""
                         lbl選択件数_仕入先.Text = "0件"
 
-                    Case 12
+                    Case C_クラス
                         gudt検索条件.strCLASS_CD = ""
                         gudt検索条件.strTENPO_NM = ""
                         lbl選択件数_クラス.Text = "0件"
-                    Case 14
+                    Case C_レポート
                         ' The report code is set to Nothing, not "".
                         gudt検索条件.strReportCode = Nothing
                         lbl選択件数_レポート.Text = "0件"
 
-                    Case 19
+                    Case C_季節
                         gudt検索条件.strSEASON_CD = ""
                         gudt検索条件.strSEASON_NM = ""
                         lbl選択件数_シーズン.Text = "0件"
-                    Case 6
+                    Case C_部門
                         gudt検索条件.strBUMON_CD = ""
                         gudt検索条件.strBUMON_NM = ""
                         lbl選択件数_部門.Text = "0件"
-                    Case 16
+                    Case C_品番
                         gudt検索条件.strHINBAN_CD = ""
                         gudt検索条件.strHINBAN_NM = ""
                         lbl選択件数_品番.Text = "0件"
@@ -411,7 +411,7 @@ Partial Public Class frmMT2540
             ' the check is turned back on.
             WelvolorTextBox.WelvolorTextBox.WelvolorExitCheckSh = True
         Else
-            If intI = 1 Or intI = 3 Or intI = 13 Then
+            If intI = C_F終了 Or intI = C_F中止 Or intI = C_F担当 Then
                 WelvolorTextBox.WelvolorTextBox.WelvolorExitCheckSh = False
 
                 mblnChk_Cancel = True
@@ -431,12 +431,12 @@ Partial Public Class frmMT2540
 
         Select Case e
 
-            Case 1
+            Case C_F終了
 
                 ' Closing raises FormClosed, which saves settings and releases the shared objects.
                 Call Me.Close()
 
-            Case 3  '初期表示
+            Case C_F中止  '初期表示
 
                 Call sub画面初期化()   'アクティブコントロールの初期化
                 CntFP.mcntFPstrMsg = ""
@@ -444,7 +444,7 @@ Partial Public Class frmMT2540
 
                 Call subSetFocus_KeyControl()
 
-            Case 6  '印刷
+            Case C_F即印刷  '印刷
 
                 Dim strMsg_pri As String
                 ' Print, PDF, CSV and title output all need rows from the last search in gdtbMain.
@@ -471,7 +471,7 @@ Partial Public Class frmMT2540
                 CntFP.cntsubFP_Disp(5)
 
                 Call subSetFocus_KeyControl()
-            Case 7  'PDF出力
+            Case C_FＰＤＦ  'PDF出力
                 Dim strMsg_PDF As String
                 If gdtbMain.Rows.Count = 0 Then
                     strMsg_PDF = "印刷するデータを検索してから行います。"
@@ -508,7 +508,7 @@ Partial Public Class frmMT2540
 
                 Call subSetFocus_KeyControl()
 
-            Case 8  'ＣＳＶ出力
+            Case C_FＣＳＶ  'ＣＳＶ出力
 
                 Dim strMsg_出力 As String
                 If gdtbMain.Rows.Count = 0 Then
@@ -528,7 +528,7 @@ Partial Public Class frmMT2540
 
                 Call subSetFocus_KeyControl()
 
-            Case 5  'タイトル
+            Case C_F印刷  'タイトル
                 Dim strMsg_タイトル As String
                 If gdtbMain.Rows.Count = 0 Then
                     strMsg_タイトル = "印刷するデータを検索してから行います。"
@@ -550,7 +550,7 @@ Partial Public Class frmMT2540
 
                 Call subSetFocus_KeyControl()
 
-            Case 12 '検索
+            Case C_F実行 '検索
                 ' While mblnDoubleAction is True, a second search request is ignored.
                 If mblnDoubleAction = True Then
                     Exit Sub
@@ -579,7 +579,7 @@ Partial Public Class frmMT2540
 
                 mblnDoubleAction = False
 
-            Case 13     'マスタ参照
+            Case C_F担当     'マスタ参照
                 'マスタ参照ボタンは選択コンボでの初期選択を実施する
                 '（SetFocus ⇒ KeyDown 発生）
                 'あまり望ましくないが暫定処置します。
@@ -589,7 +589,7 @@ Partial Public Class frmMT2540
 
                 Call subSetFocus_KeyControl()
 
-            Case 17     '設定画面起動
+            Case C_F設定     '設定画面起動
 
                 Dim frmSettingForm As New frmMT2540_設定
                 frmSettingForm.ShowDialog()
@@ -639,7 +639,7 @@ Partial Public Class frmMT2540
         End If
         ' The colons are stripped from the group box caption. Index 1 is the date-mode group and
         ' index 2 the item/code group.
-        CntFP.mcntFPstrMsg = Replace(gudtラジオボックス項目Data(1).mstrGbxNm.Trim, ":", "", , , CompareMethod.Binary) & _
+        CntFP.mcntFPstrMsg = Replace(gudtラジオボックス項目Data(C_ラジオ1).mstrGbxNm.Trim, ":", "", , , CompareMethod.Binary) & _
                              "を選択してください。"
         Call CntFP.cntsubFP_Disp(5)
     End Sub
@@ -681,7 +681,7 @@ Partial Public Class frmMT2540
             gblnFlgGuidMsg残す = False
             Exit Sub
         End If
-        CntFP.mcntFPstrMsg = Replace(gudtラジオボックス項目Data(2).mstrGbxNm.Trim, ":", "", , , CompareMethod.Binary) & _
+        CntFP.mcntFPstrMsg = Replace(gudtラジオボックス項目Data(C_ラジオ2).mstrGbxNm.Trim, ":", "", , , CompareMethod.Binary) & _
                              "を選択してください。"
         Call CntFP.cntsubFP_Disp(5)
 

@@ -24,12 +24,12 @@ Partial Public Class frmMT2540
 
 		' The item number picker opens only when field 16's flag is 10 or 11. For any other flag
 		' this method does nothing.
-		If gudt項目Data(16).mintFlag = 10 Or gudt項目Data(16).mintFlag = 11 Then
+		If gudt項目Data(C_品番).mintFlag = 10 Or gudt項目Data(C_品番).mintFlag = 11 Then
 
 			With Frm品番選択
 				' Asterisks and colons are stripped from the field caption before it becomes the
 				' picker title.
-				.mstr名称 = Replace(Replace(gudt項目Data(16).mstrName, "*", ""), ":", "")
+				.mstr名称 = Replace(Replace(gudt項目Data(C_品番).mstrName, "*", ""), ":", "")
 				.mintBumon_Max = gudt検索条件.intHinban_Max
 				.mintGroup_Max = gudt検索条件.intGroup_Max
 				.mudtBUMON_SET = gudt検索条件.udtBUMON_SET
@@ -99,10 +99,10 @@ Partial Public Class frmMT2540
 
 		With gFrm店舗選択
 			.gobjcommDB = gobjCommDB
-			.mint店舗選択 = gudt項目Data(1).mintFlag
-			.mstr名称 = Replace(Replace(gudt項目Data(1).mstrName, "*", ""), ":", "")
-			.mintTenpo_S = gudt項目Data(1).mlngInitFrom
-			.mintTenpo_E = gudt項目Data(1).mlngInitTo
+			.mint店舗選択 = gudt項目Data(C_店舗).mintFlag
+			.mstr名称 = Replace(Replace(gudt項目Data(C_店舗).mstrName, "*", ""), ":", "")
+			.mintTenpo_S = gudt項目Data(C_店舗).mlngInitFrom
+			.mintTenpo_E = gudt項目Data(C_店舗).mlngInitTo
 			.mintTenpo_Max = gudt検索条件.intTenpo_Max
 			.gobjcommDB.mbln起動終了No_Log = True
 			.ShowDialog()
@@ -149,25 +149,25 @@ Partial Public Class frmMT2540
 		Dim i As Integer
 		Dim strWork, strWorkNM As String		' 作業用文字列
 
-		If gudt項目Data(6).mintFlag = 10 Or gudt項目Data(6).mintFlag = 11 Then
+		If gudt項目Data(C_部門).mintFlag = 10 Or gudt項目Data(C_部門).mintFlag = 11 Then
 			frm = gFrm部門選択
 			With frm
 				.gobjcommDB = gobjCommDB
-				.mint部門選択 = gudt項目Data(6).mintFlag
-				.mstr名称 = Replace(Replace(gudt項目Data(6).mstrName, "*", ""), ":", "")
+				.mint部門選択 = gudt項目Data(C_部門).mintFlag
+				.mstr名称 = Replace(Replace(gudt項目Data(C_部門).mstrName, "*", ""), ":", "")
 				.mintBumon_Max = gudt検索条件.intBumon_Max
 				' The group range is set only when field 5's flag is 1. When field 5's
 				' mintToTxtFlag is 0, the end equals the start, giving a single value.
-				If gudt項目Data(5).mintFlag = 1 Then
-					.mintGroup_S = gudt項目Data(5).mlngInitFrom
-					If gudt項目Data(5).mintToTxtFlag = 0 Then
-						.mintGroup_E = gudt項目Data(5).mlngInitFrom
+				If gudt項目Data(C_分類).mintFlag = 1 Then
+					.mintGroup_S = gudt項目Data(C_分類).mlngInitFrom
+					If gudt項目Data(C_分類).mintToTxtFlag = 0 Then
+						.mintGroup_E = gudt項目Data(C_分類).mlngInitFrom
 					Else
-						.mintGroup_E = gudt項目Data(5).mlngInitTo
+						.mintGroup_E = gudt項目Data(C_分類).mlngInitTo
 					End If
 				End If
-				.mintBumon_S = gudt項目Data(6).mlngInitFrom
-				.mintBumon_E = gudt項目Data(6).mlngInitTo
+				.mintBumon_S = gudt項目Data(C_部門).mlngInitFrom
+				.mintBumon_E = gudt項目Data(C_部門).mlngInitTo
 				.gobjcommDB.mbln起動終了No_Log = True
 				.ShowDialog()
 				If .mblnOutFlag = True Then '  終了ボタン押下時("0", ,"終了")

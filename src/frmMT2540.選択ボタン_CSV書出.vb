@@ -43,47 +43,47 @@ Partial Public Class frmMT2540
 
         ' Tag must hold a number, or CInt throws; a Tag outside these cases does nothing.
         Select Case CInt(CType(sender, Control).Tag)
-            Case 1
+            Case C_店舗
                 '店舗
                 Call Sub店舗自由選択()
                 lbl選択件数_店舗.Text = gudt検索条件.intTenpo_Sel.ToString & "件"
                 Me.SelectNextControl(Me.ActiveControl, True, True, True, True)
-            Case 8
+            Case C_メーカー
                 'メーカー
                 Call Subメーカー自由選択()
                 lbl選択件数_メーカー.Text = gudt検索条件.intmaker_Sel.ToString & "件"
                 Me.SelectNextControl(Me.ActiveControl, True, True, True, True)
-            Case 7
+            Case C_仕入先
                 '仕入先
                 Call Sub仕入先自由選択()
                 lbl選択件数_仕入先.Text = gudt検索条件.intSiire_Sel.ToString & "件"
                 Me.SelectNextControl(Me.ActiveControl, True, True, True, True)
-            Case 12
+            Case C_クラス
                 'クラス
 
                 Call Subクラス自由選択()
                 lbl選択件数_クラス.Text = gudt検索条件.intClass_Sel.ToString & "件"
                 Me.SelectNextControl(Me.ActiveControl, True, True, True, True)
 
-            Case 14
+            Case C_レポート
                 'レポート
 
                 Call Subレポート自由選択()
                 lbl選択件数_レポート.Text = gudt検索条件.intReport_Sel.ToString & "件"
                 Me.SelectNextControl(Me.ActiveControl, True, True, True, True)
-            Case 19
+            Case C_季節
                 '季節
 
                 Call Sub季節自由選択()
                 lbl選択件数_シーズン.Text = gudt検索条件.intKisetu_Sel.ToString & "件"
                 Me.SelectNextControl(Me.ActiveControl, True, True, True, True)
-            Case 6
+            Case C_部門
                 '部門
 
                 Call Sub部門自由選択()
                 lbl選択件数_部門.Text = gudt検索条件.intBumon_Sel.ToString & "件"
                 Me.SelectNextControl(Me.ActiveControl, True, True, True, True)
-            Case 16
+            Case C_品番
                 '品番指定
 
                 Call Sub品番自由選択()
@@ -303,14 +303,14 @@ Partial Public Class frmMT2540
         Dim i As Integer
 
 
-        For i = 1 To 4
+        For i = C_ヘッダー1 To C_ヘッダー4
 
-            If i <> 1 Then
+            If i <> C_ヘッダー1 Then
                 strBuffer = strBuffer & vbCrLf
             End If
 
             Select Case i
-                Case 1
+                Case C_ヘッダー1
 
                     '名称行設定
 
@@ -325,7 +325,7 @@ Partial Public Class frmMT2540
                     strBuffer = strBuffer + "," + gudt帳票ヘッダー項目Data(i).mstrHeaderNm9.Trim()
 
 
-                Case 2
+                Case C_ヘッダー2
 
                     '名称行設定
                     strBuffer = strBuffer & gudt帳票ヘッダー項目Data(i).mstrHeaderNm1.Trim()
@@ -338,7 +338,7 @@ Partial Public Class frmMT2540
                     strBuffer = strBuffer + "," + gudt帳票ヘッダー項目Data(i).mstrHeaderNm8.Trim()
                     strBuffer = strBuffer + "," + gudt帳票ヘッダー項目Data(i).mstrHeaderNm9.Trim()
 
-                Case 3
+                Case C_ヘッダー3
 
                     '名称行設定
 
@@ -351,7 +351,7 @@ Partial Public Class frmMT2540
                     strBuffer = strBuffer + "," + gudt帳票ヘッダー項目Data(i).mstrHeaderNm7.Trim()
                     strBuffer = strBuffer + "," + gudt帳票ヘッダー項目Data(i).mstrHeaderNm8.Trim()
 
-                Case 4
+                Case C_ヘッダー4
 
                     '名称行設定
 
@@ -613,7 +613,7 @@ Partial Public Class frmMT2540
                 ' mstrNm stay empty.
                 Case 4, 10, 18, 20, 28
 
-                    If (gudt項目Data(1).mintFlag = 1) Then
+                    If (gudt項目Data(C_店舗).mintFlag = 1) Then
                     End If
                 Case Else
                     .mblnInCond1_Flag = False

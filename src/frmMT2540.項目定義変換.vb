@@ -190,7 +190,7 @@ Partial Public Class frmMT2540
 
             ' Item 16 keeps its initial range as text, with the To value trimmed. Every other item
             ' must hold whole numbers in columns 13 and 14, or CLng throws.
-            If intI = 16 Then
+            If intI = C_品番 Then
                 .mstrInitFrom = strData(13)
                 .mstrInitTo = strData(14).Trim
             Else
@@ -218,32 +218,32 @@ Partial Public Class frmMT2540
         Dim strNM_WK As String
         Dim intI As Integer
 
-        If gudt項目Data(8).mintFlag = 10 Or _
-            gudt項目Data(8).mintFlag = 11 Then
+        If gudt項目Data(C_メーカー).mintFlag = 10 Or _
+            gudt項目Data(C_メーカー).mintFlag = 11 Then
 
             With gFrmメーカー選択
 
                 .gobjcommDB = gobjCommDB
-                .mintメーカー選択 = gudt項目Data(8).mintFlag
+                .mintメーカー選択 = gudt項目Data(C_メーカー).mintFlag
                 ' The dialog gets the item label with every "*" and ":" removed.
-                .mstr名称 = Replace(Replace(gudt項目Data(8).mstrName, "*", ""), ":", "")
+                .mstr名称 = Replace(Replace(gudt項目Data(C_メーカー).mstrName, "*", ""), ":", "")
                 .mintmaker_Max = gudt検索条件.intmaker_Max
 
-                If gudt項目Data(5).mintFlag = 1 Then
+                If gudt項目Data(C_分類).mintFlag = 1 Then
 
-                    .mintGroup_S = CInt(gudt項目Data(5).mlngInitFrom)
+                    .mintGroup_S = CInt(gudt項目Data(C_分類).mlngInitFrom)
 
-                    If gudt項目Data(5).mintToTxtFlag = 0 Then
-                        .mintGroup_E = CInt(gudt項目Data(5).mlngInitFrom)
+                    If gudt項目Data(C_分類).mintToTxtFlag = 0 Then
+                        .mintGroup_E = CInt(gudt項目Data(C_分類).mlngInitFrom)
                     Else
-                        .mintGroup_E = CInt(gudt項目Data(5).mlngInitTo)
+                        .mintGroup_E = CInt(gudt項目Data(C_分類).mlngInitTo)
                     End If
 
                 End If
 
                 ' CInt throws OverflowException if the stored Long is outside the Integer range.
-                .mintmaker_S = CInt(gudt項目Data(8).mlngInitFrom)
-                .mintmaker_E = CInt(gudt項目Data(8).mlngInitTo)
+                .mintmaker_S = CInt(gudt項目Data(C_メーカー).mlngInitFrom)
+                .mintmaker_E = CInt(gudt項目Data(C_メーカー).mlngInitTo)
                 .gobjcommDB.mbln起動終了No_Log = True
 
                 ' ShowDialog throws InvalidOperationException on a form that is already visible,
@@ -312,30 +312,30 @@ Partial Public Class frmMT2540
         Dim strNM_WK As String
         Dim intI As Integer
 
-        If gudt項目Data(7).mintFlag = 10 Or _
-            gudt項目Data(7).mintFlag = 11 Then
+        If gudt項目Data(C_仕入先).mintFlag = 10 Or _
+            gudt項目Data(C_仕入先).mintFlag = 11 Then
 
             With gFrm仕入選択
 
                 .gobjcommDB = gobjCommDB
-                .mint仕入先選択 = gudt項目Data(7).mintFlag
-                .mstr名称 = Replace(Replace(gudt項目Data(7).mstrName, "*", ""), ":", "")
+                .mint仕入先選択 = gudt項目Data(C_仕入先).mintFlag
+                .mstr名称 = Replace(Replace(gudt項目Data(C_仕入先).mstrName, "*", ""), ":", "")
                 .mintSiire_Max = gudt検索条件.intSiire_Max
 
-                If gudt項目Data(5).mintFlag = 1 Then
+                If gudt項目Data(C_分類).mintFlag = 1 Then
 
-                    .mintGroup_S = CInt(gudt項目Data(5).mlngInitFrom)
+                    .mintGroup_S = CInt(gudt項目Data(C_分類).mlngInitFrom)
 
-                    If gudt項目Data(5).mintToTxtFlag = 0 Then
-                        .mintGroup_E = CInt(gudt項目Data(5).mlngInitFrom)
+                    If gudt項目Data(C_分類).mintToTxtFlag = 0 Then
+                        .mintGroup_E = CInt(gudt項目Data(C_分類).mlngInitFrom)
                     Else
-                        .mintGroup_E = CInt(gudt項目Data(5).mlngInitTo)
+                        .mintGroup_E = CInt(gudt項目Data(C_分類).mlngInitTo)
                     End If
 
                 End If
 
-                .mintSiire_S = CInt(gudt項目Data(7).mlngInitFrom)
-                .mintSiire_E = CInt(gudt項目Data(7).mlngInitTo)
+                .mintSiire_S = CInt(gudt項目Data(C_仕入先).mlngInitFrom)
+                .mintSiire_E = CInt(gudt項目Data(C_仕入先).mlngInitTo)
                 .gobjcommDB.mbln起動終了No_Log = True
 
                 .ShowDialog()
@@ -389,17 +389,17 @@ Partial Public Class frmMT2540
         Dim strNM_WK As String
         Dim intI As Integer
 
-        If gudt項目Data(19).mintFlag = 10 Or _
-            gudt項目Data(19).mintFlag = 11 Then
+        If gudt項目Data(C_季節).mintFlag = 10 Or _
+            gudt項目Data(C_季節).mintFlag = 11 Then
 
             With gFrm季節選択
 
                 .gobjcommDB = gobjCommDB
-                .mint季節選択 = gudt項目Data(19).mintFlag
-                .mstr名称 = Replace(Replace(gudt項目Data(19).mstrName, "*", ""), ":", "")
+                .mint季節選択 = gudt項目Data(C_季節).mintFlag
+                .mstr名称 = Replace(Replace(gudt項目Data(C_季節).mstrName, "*", ""), ":", "")
                 .mintKisetu_Max = gudt検索条件.intKisetu_Max
-                .mintKisetu_S = CInt(gudt項目Data(19).mlngInitFrom)
-                .mintKisetu_E = CInt(gudt項目Data(19).mlngInitTo)
+                .mintKisetu_S = CInt(gudt項目Data(C_季節).mlngInitFrom)
+                .mintKisetu_E = CInt(gudt項目Data(C_季節).mlngInitTo)
                 .gobjcommDB.mbln起動終了No_Log = True
 
                 .ShowDialog()
