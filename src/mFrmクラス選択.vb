@@ -61,14 +61,14 @@ Public Class mFrmクラス選択
     Private Sub subMdtbMain_Set()
         mdtbMain.Reset()
 
-        Dim dataSET(0) As DataColumn
+        Dim PrimaryKeys(0) As DataColumn
 
         mdtbMain.Clear()
 
         ' This key is what Rows.Find in dtbMain_ADD searches on.
-        dataSET(0) = mdtbMain.Columns.Add("CD", GetType(Integer))
+        PrimaryKeys(0) = mdtbMain.Columns.Add("CD", GetType(Integer))
         mdtbMain.Columns("CD").DefaultValue = 0
-        mdtbMain.PrimaryKey = dataSET
+        mdtbMain.PrimaryKey = PrimaryKeys
         mdtbMain.Columns.Add("NM", GetType(String))
         mdtbMain.Columns("NM").DefaultValue = ""
         ' Boolean, because Mono's grid shows and toggles a tick only for a Boolean.
@@ -275,7 +275,7 @@ Public Class mFrmクラス選択
             End With
         Next
     End Sub
-    Private Sub dgvTENPO_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvClass.CellDoubleClick
+    Private Sub dgvClass_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvClass.CellDoubleClick
         Dim intRow As Integer
         Dim intCol As Integer
         intRow = e.RowIndex
@@ -317,7 +317,7 @@ Public Class mFrmクラス選択
 
     End Function
     Private Sub dtbMain_ADD()
-        Dim drPARTS As DataRow
+        Dim drClass As DataRow
         Dim drMain As DataRow
         Dim aryKey(0) As Object
         Dim intCnt As Integer
@@ -325,17 +325,17 @@ Public Class mFrmクラス選択
 
         intCnt_Max = mdtbClass.Rows.Count - 1
         For intCnt = 0 To intCnt_Max
-            drPARTS = mdtbClass.Rows(intCnt)
+            drClass = mdtbClass.Rows(intCnt)
 
-            aryKey(0) = CInt(drPARTS("CD"))
+            aryKey(0) = CInt(drClass("CD"))
 
             'データテーブルに読込済のデータが存在するか否か
             drMain = mdtbMain.Rows.Find(aryKey)
             '   NON  ：新規
             If drMain Is Nothing Then
                 drMain = mdtbMain.NewRow()
-                drMain("CD") = CInt(drPARTS("CD"))
-                drMain("NM") = CStr(drPARTS("NM"))
+                drMain("CD") = CInt(drClass("CD"))
+                drMain("NM") = CStr(drClass("NM"))
                 drMain("SEL") = 1
                 mdtbMain.Rows.Add(drMain)
             End If

@@ -60,7 +60,7 @@ Public Class mFrm品番選択
     Dim mstrSQL_Order As String
     Dim mAryList As ArrayList
     Dim mdtbGroup As New DataTable
-    Dim mdtbTenpo As New DataTable
+    Dim mdtbHinban As New DataTable
     Dim mdtbMain As New DataTable
     Dim blnDataGrid_set As Boolean
     Const mstrPGMID As String = "Frm品番選択"           '例外発生時のプログラムID出力用
@@ -133,7 +133,7 @@ Public Class mFrm品番選択
         End If
     End Sub
 
-    Private Sub mFrm部門選択_FormClosed(sender As Object, e As FormClosedEventArgs) Handles MyBase.FormClosed
+    Private Sub mfrm_FormClosed(sender As Object, e As FormClosedEventArgs) Handles MyBase.FormClosed
     End Sub
 
 #End Region
@@ -386,32 +386,32 @@ Public Class mFrm品番選択
     End Sub
 
     Private Sub dtbMain_ADD()
-        Dim TenpoRow As DataRow
+        Dim HinbanRow As DataRow
         Dim MainRow As DataRow
-        Dim TenpoKeys(0) As Object
+        Dim HinbanKeys(0) As Object
         Dim MainKeys(0) As Object
         Dim i As Integer
         Dim ii As Integer   '追加用
         Dim intCnt As Integer
         Dim strWork As String
 
-        intCnt = mdtbTenpo.Rows.Count - 1
+        intCnt = mdtbHinban.Rows.Count - 1
 
         For i = 0 To intCnt
-            TenpoRow = mdtbTenpo.Rows(i)
-            TenpoKeys(0) = CStr(TenpoRow("CD"))      'プライマリーキーで検索
+            HinbanRow = mdtbHinban.Rows(i)
+            HinbanKeys(0) = CStr(HinbanRow("CD"))      'プライマリーキーで検索
             ' CD is the primary key set in subMdtbMain_Set. A part number already listed, even
             ' under another maker, is skipped and keeps its first GRUP and BSEL, so repeating F3
             ' adds no duplicates.
-            MainRow = Me.mdtbMain.Rows.Find(TenpoKeys)  '存在の有無　検索　Null の場合なし
+            MainRow = Me.mdtbMain.Rows.Find(HinbanKeys)  '存在の有無　検索　Null の場合なし
             If MainRow Is Nothing Then
                 MainRow = Me.mdtbMain.NewRow()              '新規
-                MainRow("CD") = CStr(TenpoRow("CD"))
-                MainRow("BNM") = CStr(TenpoRow("NM"))
-                MainRow("GRUP") = CInt(TenpoRow("GRUP"))
+                MainRow("CD") = CStr(HinbanRow("CD"))
+                MainRow("BNM") = CStr(HinbanRow("NM"))
+                MainRow("GRUP") = CInt(HinbanRow("GRUP"))
                 ' New part numbers arrive ticked.
                 MainRow("BSEL") = 1
-                MainRow("BUMON") = CInt(TenpoRow("BUMON"))
+                MainRow("BUMON") = CInt(HinbanRow("BUMON"))
                 mdtbMain.Rows.Add(MainRow)
             End If
         Next i
@@ -443,8 +443,8 @@ Public Class mFrm品番選択
         mstrSQL = mstrSQL & "    AND UPPER(hin.HINBAN(+)) = UPPER(syh.HINBAN)"
         mstrSQL = mstrSQL & "  GROUP BY UPPER(syh.HINBAN)"
         mstrSQL = mstrSQL & "  ORDER BY 1  "
-        Call mdtbTenpo.Clear()
-        If FncSQL_EXEC(mstrPGMID, mstrSQL, mdtbTenpo) = True Then
+        Call mdtbHinban.Clear()
+        If FncSQL_EXEC(mstrPGMID, mstrSQL, mdtbHinban) = True Then
             Call dtbMain_ADD()                  'データセット
             Call sub部門表示()                   'データセット
         End If
@@ -471,18 +471,18 @@ Public Class mFrm品番選択
     End Sub    '店削除
 
     Private Sub sub部門表示()
-        Dim strFilter As String = " CD "
+        Dim strSort As String = " CD "
         Dim dv As DataView
-        Dim m As DataRowView
+        Dim drv As DataRowView
         Dim dt As DataTable
         dv = mdtbMain.DefaultView   'テーブルのデフォルトビューを戻す
         ' Clone copies the schema together with its primary key, so Rows.Find keeps working on the
         ' replacement table.
         dt = mdtbMain.Clone()       'データ・テーブル構造を複製
 
-        dv.Sort = strFilter         '指定された並び順でビューを並べ替え
-        For Each m In dv
-            dt.ImportRow(m.Row)     '指定した DataRow を DataTable にコピー
+        dv.Sort = strSort         '指定された並び順でビューを並べ替え
+        For Each drv In dv
+            dt.ImportRow(drv.Row)     '指定した DataRow を DataTable にコピー
         Next
         Call mdtbMain.Clear()       'メイン・テーブルのクリア
         ' From here mdtbMain is the sorted copy, and the grid is rebound to it below.
@@ -492,7 +492,7 @@ Public Class mFrm品番選択
         dgvBUMON.Focus()
     End Sub
 
-    Private Sub dgvTENPO_CellDoubleClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvBUMON.CellDoubleClick
+    Private Sub dgvBUMON_CellDoubleClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvBUMON.CellDoubleClick
 
         Dim rowIdx As Integer
         Dim clmnIdx As Integer
