@@ -522,8 +522,8 @@ Partial Public Class frmMT2540
         ' without a result. A negative intMaster opens master type Abs(intMaster) but keeps the
         ' sign for the focus rule below. So -14 and 14 open the same master and differ only in
         ' cursor movement.
-        Dim mlng検索ByMasterGet As Long
-        mlng検索ByMasterGet = -1
+        Dim lng検索ByMasterGet As Long
+        lng検索ByMasterGet = -1
         With gFrmMs_Get
             ' gFrmMs_Get is not created here, so its fields keep whatever the last search left in
             ' them. Every input condition is reset first; leaving one out would carry the previous
@@ -580,13 +580,13 @@ Partial Public Class frmMT2540
                     Case Else  'マスタ表示タイプ(カーソル位置を先に進める)
                         SelectNextControl(ActiveControl, True, True, True, True)
                 End Select
-                mlng検索ByMasterGet = .mlngOutCD
+                lng検索ByMasterGet = .mlngOutCD
                 ' Trailing spaces are trimmed before the name goes on the label. The label is not
                 ' touched when nothing is chosen.
                 If lblNM IsNot Nothing Then lblNM.Text = .mstrOutNM.TrimEnd
             End If
         End With
-        fnc検索ByMasterGet = mlng検索ByMasterGet
+        fnc検索ByMasterGet = lng検索ByMasterGet
 
     End Function
     ''' <summary>

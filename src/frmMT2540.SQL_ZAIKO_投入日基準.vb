@@ -35,7 +35,7 @@ Partial Public Class frmMT2540
         Dim strHINBAN As String = ""
         Dim strKISETU As String = ""
         Dim strSIIRE As String = ""
-        Dim strDate As String = ""
+        Dim strSQL2 As String = ""
         Dim strSyohn As String = ""
         Dim strTANTO As String = ""
         Dim strCLASS As String = ""
@@ -243,9 +243,9 @@ Partial Public Class frmMT2540
         ' Collapses the stocktake row and the movement rows of one store and product into a single
         ' balance.
         fncSQL_ZAIKO_投入日基準 += "      GROUP BY tmp.TENPO, tmp.JAN                                                 " & vbCrLf
-        ' strDate keeps the unexpanded template. The placeholders must survive until the four
+        ' strSQL2 keeps the unexpanded template. The placeholders must survive until the four
         ' Replace calls below.
-        strDate = fncSQL_ZAIKO_投入日基準
+        strSQL2 = fncSQL_ZAIKO_投入日基準
 
         ' The result is wrapped in parentheses so the caller can embed it as an inline view.
         fncSQL_ZAIKO_投入日基準 = ""
@@ -286,7 +286,7 @@ Partial Public Class frmMT2540
         fncSQL_ZAIKO_投入日基準 += "  FROM     (                                                     " & vbCrLf
         ' The end-of-period snapshot: both the stocktake cutoff and the movement cutoff are
         ' inDateT.
-        fncSQL_ZAIKO_投入日基準 += Replace(Replace(strDate, "%DATE1%", "TO_DATE(" & inDateT & ",'YYYYMMDD')"), "%DATE2%", "TO_DATE(" & inDateT & ",'YYYYMMDD')")
+        fncSQL_ZAIKO_投入日基準 += Replace(Replace(strSQL2, "%DATE1%", "TO_DATE(" & inDateT & ",'YYYYMMDD')"), "%DATE2%", "TO_DATE(" & inDateT & ",'YYYYMMDD')")
         fncSQL_ZAIKO_投入日基準 += "           ) tmp0                                                " & vbCrLf
         fncSQL_ZAIKO_投入日基準 += "UNION ALL                                                        " & vbCrLf
         fncSQL_ZAIKO_投入日基準 += "SELECT                                                           " & vbCrLf
@@ -309,7 +309,7 @@ Partial Public Class frmMT2540
         ' branches that join SYOHN as syh. Swapping the two aliases, or moving a placeholder to
         ' another block, breaks the SQL. Oracle date plus a number adds days: with SSDATE on the
         ' 10th of a 31-day month and inDate1T 30, the cutoff is the 9th of the next month.
-        fncSQL_ZAIKO_投入日基準 += Replace(Replace(strDate, "%DATE1%", "TO_DATE(tnpjan.SSDATE,'YYYYMMDD') + " & inDate1T), "%DATE2%", "TO_DATE(syh.SSDATE,'YYYYMMDD') + " & inDate1T)
+        fncSQL_ZAIKO_投入日基準 += Replace(Replace(strSQL2, "%DATE1%", "TO_DATE(tnpjan.SSDATE,'YYYYMMDD') + " & inDate1T), "%DATE2%", "TO_DATE(syh.SSDATE,'YYYYMMDD') + " & inDate1T)
         fncSQL_ZAIKO_投入日基準 += "           ) tmp1                                                " & vbCrLf
         fncSQL_ZAIKO_投入日基準 += "UNION ALL                                                        " & vbCrLf
         fncSQL_ZAIKO_投入日基準 += "SELECT                                                           " & vbCrLf
@@ -329,7 +329,7 @@ Partial Public Class frmMT2540
         fncSQL_ZAIKO_投入日基準 += "         , 0                             AS  ZAI3_UKEI           " & vbCrLf
         fncSQL_ZAIKO_投入日基準 += "  FROM     (                                                     " & vbCrLf
         ' Same expansion as ZAI1, but offset by inDate2T days.
-        fncSQL_ZAIKO_投入日基準 += Replace(Replace(strDate, "%DATE1%", "TO_DATE(tnpjan.SSDATE,'YYYYMMDD') + " & inDate2T), "%DATE2%", "TO_DATE(syh.SSDATE,'YYYYMMDD') + " & inDate2T)
+        fncSQL_ZAIKO_投入日基準 += Replace(Replace(strSQL2, "%DATE1%", "TO_DATE(tnpjan.SSDATE,'YYYYMMDD') + " & inDate2T), "%DATE2%", "TO_DATE(syh.SSDATE,'YYYYMMDD') + " & inDate2T)
         fncSQL_ZAIKO_投入日基準 += "           ) tmp2                                                " & vbCrLf
         fncSQL_ZAIKO_投入日基準 += "UNION ALL                                                        " & vbCrLf
         fncSQL_ZAIKO_投入日基準 += "SELECT                                                           " & vbCrLf
@@ -349,7 +349,7 @@ Partial Public Class frmMT2540
         fncSQL_ZAIKO_投入日基準 += "         , tmp3.UKEI                     AS  ZAI3_UKEI           " & vbCrLf
         fncSQL_ZAIKO_投入日基準 += "  FROM     (                                                     " & vbCrLf
         ' Same expansion as ZAI1, but offset by inDate3T days.
-        fncSQL_ZAIKO_投入日基準 += Replace(Replace(strDate, "%DATE1%", "TO_DATE(tnpjan.SSDATE,'YYYYMMDD') + " & inDate3T), "%DATE2%", "TO_DATE(syh.SSDATE,'YYYYMMDD') + " & inDate3T)
+        fncSQL_ZAIKO_投入日基準 += Replace(Replace(strSQL2, "%DATE1%", "TO_DATE(tnpjan.SSDATE,'YYYYMMDD') + " & inDate3T), "%DATE2%", "TO_DATE(syh.SSDATE,'YYYYMMDD') + " & inDate3T)
         fncSQL_ZAIKO_投入日基準 += "           ) tmp3                                                " & vbCrLf
         fncSQL_ZAIKO_投入日基準 += "           )                                                     " & vbCrLf
         ' Merges the four snapshot rows into one per store and product. A pair with no rows in one

@@ -32,7 +32,7 @@ Partial Public Class frmMT2540
     Private mstrCommand As String            'コマンドライン（デリミタ＝","）
     Private mstrCd As String                       'コマンドラインから取得したコード（商品、得意先、社員）
     Private mstrNm As String                      'コマンドラインから取得した名称（商品、得意先、社員）
-    Private mintHeaderBackColor As Color       'ヘッダー入力項目　背景色
+    Private mcolHeaderBackColor As Color       'ヘッダー入力項目　背景色
 
     '明細部のコントロール名等の保持（UT_Mejo_Nameに対応）
     '明細部のコントロールの並び順の保持（UT_Mejo_Orderに対応）

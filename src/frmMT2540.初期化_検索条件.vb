@@ -217,7 +217,7 @@ Partial Public Class frmMT2540
             .ExitOnArrows = True 'どちらかの矢印キーを押されたら列の編集を終了して移動するかを示す値
             .AllowUserToAddMRows = False  '行の追加を禁止
 
-            mintHeaderBackColor = .ColumnHeaders(0, 0).BackColor '色情報だけとる（Clearで消えるので）
+            mcolHeaderBackColor = .ColumnHeaders(0, 0).BackColor '色情報だけとる（Clearで消えるので）
 
         End With
     End Sub
@@ -247,7 +247,7 @@ Partial Public Class frmMT2540
         Dim strMaker2 As String = ""
         Dim strSiire2 As String = ""
 
-        Dim intTest As Integer = 0
+        Dim int開始週開始日 As Integer = 0
         Dim intSelect_F As Integer = 0
         Dim intSelect_T As Integer = 0
 
@@ -321,10 +321,10 @@ Partial Public Class frmMT2540
             DtWork1 = CDate(Format(gudt検索条件.int投入期間_F, "0000/00/00"))
             ' Start week N moves the check date by (N-1)*7 days, so week 1 checks the first
             ' introduction day and week 3 checks 14 days later.
-            intTest = CInt(Format(DtWork1.AddDays((gudt検索条件.int開始週 - 1) * 7), "yyyyMMdd"))
+            int開始週開始日 = CInt(Format(DtWork1.AddDays((gudt検索条件.int開始週 - 1) * 7), "yyyyMMdd"))
 
             ' The chosen start week must begin on or before the reference date.
-            If intTest > gudt検索条件.int指定日 Then
+            If int開始週開始日 > gudt検索条件.int指定日 Then
                 strMSG = "開始週は指定日以下で指定して下さい。"
                 MessageBox.Show(strMSG, "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Me.txt開始週.Focus()
@@ -515,7 +515,7 @@ Partial Public Class frmMT2540
         '▼▼▼ブレイク表現の為、背景色 初期化▼▼▼
         For intR As Integer = 0 To mrsMEISAI.ColumnHeaders.MaxRows - 1
             For intc As Integer = 0 To mrsMEISAI.ColumnHeaders.MaxColumns - 1
-                mrsMEISAI.ColumnHeaders(intc, intR).BackColor = mintHeaderBackColor
+                mrsMEISAI.ColumnHeaders(intc, intR).BackColor = mcolHeaderBackColor
             Next
         Next
 

@@ -402,16 +402,16 @@ Partial Public Class frmMT2540
     ''* 戻り値       
     ''* 引数        なし
     ''************************************************************************************************
-    Private Sub CntFP_cntFkey_Mouse(ByVal e As Boolean, ByVal intI As Integer) Handles CntFP.cntFkey_Mouse
+    Private Sub CntFP_cntFkey_Mouse(ByVal pblnEntry_Flg As Boolean, ByVal pintID As Integer) Handles CntFP.cntFkey_Mouse
 
-        If e = False Then
+        If pblnEntry_Flg = False Then
             mblnChk_Cancel = False
             ' WelvolorExitCheckSh is turned off only while the pointer is on F1 (close), F3 (reset)
-            ' or F13 (master lookup), so those keys can act on the current field. When e is False,
-            ' the check is turned back on.
+            ' or F13 (master lookup), so those keys can act on the current field. When pblnEntry_Flg
+            ' is False, the check is turned back on.
             WelvolorTextBox.WelvolorTextBox.WelvolorExitCheckSh = True
         Else
-            If intI = C_F終了 Or intI = C_F中止 Or intI = C_F担当 Then
+            If pintID = C_F終了 Or pintID = C_F中止 Or pintID = C_F担当 Then
                 WelvolorTextBox.WelvolorTextBox.WelvolorExitCheckSh = False
 
                 mblnChk_Cancel = True
@@ -427,9 +427,9 @@ Partial Public Class frmMT2540
     ''* 戻り値       
     ''* 引数        なし
     ''************************************************************************************************
-    Private Sub CntFP_cntFkey_Down(ByVal e As Integer) Handles CntFP.cntFkey_Down
+    Private Sub CntFP_cntFkey_Down(ByVal pintID As Integer) Handles CntFP.cntFkey_Down
 
-        Select Case e
+        Select Case pintID
 
             Case C_F終了
 
@@ -708,10 +708,10 @@ Partial Public Class frmMT2540
 
     Private Sub txtTanto_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtTanto.Validated
         ' "0" means no staff filter. Any other text is looked up by name in gdtbTANTO.
-        If DirectCast(txtTanto, TextBox).Text() = "0" Then
+        If txtTanto.Text = "0" Then
             lblTantoNM.Text = "指定なし"
         Else
-            lblTantoNM.Text = fncGetNM_MyTable(gdtbTANTO, fncCheck_CInt(DirectCast(txtTanto, TextBox).Text))
+            lblTantoNM.Text = fncGetNM_MyTable(gdtbTANTO, fncCheck_CInt(txtTanto.Text))
         End If
         lblTantoNM.Refresh()
     End Sub
@@ -724,9 +724,9 @@ Partial Public Class frmMT2540
             ' -1 means the lookup was cancelled. The name is then rebuilt from the code already
             ' typed.
             If -1 < lngSC_CD Then
-                DirectCast(txtTanto, TextBox).Text = lngSC_CD.ToString()
+                txtTanto.Text = lngSC_CD.ToString()
             Else
-                lblTantoNM.Text = fncGetNM_MyTable(gdtbTANTO, fncCheck_CInt(DirectCast(txtTanto, TextBox).Text))
+                lblTantoNM.Text = fncGetNM_MyTable(gdtbTANTO, fncCheck_CInt(txtTanto.Text))
             End If
             lblTantoNM.Refresh()
         End If
@@ -736,10 +736,10 @@ Partial Public Class frmMT2540
         If txtTanto.Enabled = True Then
             Dim lngSC_CD As Long = fnc検索ByMasterGet(intSC_INDEX, lblTantoNM)
             If -1 < lngSC_CD Then
-                DirectCast(txtTanto, TextBox).Text = lngSC_CD.ToString()
+                txtTanto.Text = lngSC_CD.ToString()
                 btn選択_メーカー.Focus()
             Else
-                lblTantoNM.Text = fncGetNM_MyTable(gdtbTANTO, fncCheck_CInt(DirectCast(txtTanto, TextBox).Text))
+                lblTantoNM.Text = fncGetNM_MyTable(gdtbTANTO, fncCheck_CInt(txtTanto.Text))
                 txtTanto.Focus()
             End If
             lblTantoNM.Refresh()
@@ -757,14 +757,14 @@ Partial Public Class frmMT2540
     Private Sub cboTanto_SelectionChangeCommitted(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboTanto.SelectionChangeCommitted
         ' SelectedIndex is used as a row index into gdtbTANTO, so the combo items must be in the
         ' same order as the table rows.
-        DirectCast(txtTanto, TextBox).Text = gdtbTANTO.Rows(cboTanto.SelectedIndex)("CD").ToString()
+        txtTanto.Text = gdtbTANTO.Rows(cboTanto.SelectedIndex)("CD").ToString()
         lblTantoNM.Text = gdtbTANTO.Rows(cboTanto.SelectedIndex)("NM").ToString()
         Me.btn選択_メーカー.Focus()
     End Sub
 
 
     Private Sub lbl指定日_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lbl指定日.Click
-        Call subShowCalendar(CType(Me.txt指定日, Control))
+        Call subShowCalendar(Me.txt指定日)
     End Sub
 
     Private Sub txt指定日_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txt指定日.KeyDown
@@ -774,7 +774,7 @@ Partial Public Class frmMT2540
     End Sub
 
     Private Sub lbl投入期間_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lbl投入期間.Click
-        Call subShowCalendar(CType(Me.txt投入期間_F, Control))
+        Call subShowCalendar(Me.txt投入期間_F)
     End Sub
     Private Sub txt投入期間_F_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txt投入期間_F.KeyDown
         If e.KeyCode = Keys.Home Then

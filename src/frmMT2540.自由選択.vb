@@ -145,13 +145,11 @@ Partial Public Class frmMT2540
 	'【備考】
 	Public Sub Sub部門自由選択()
 
-		Dim frm As Frm部門選択.mFrm部門選択
 		Dim i As Integer
 		Dim strWork, strWorkNM As String		' 作業用文字列
 
 		If gudt項目Data(C_部門).mintFlag = 10 Or gudt項目Data(C_部門).mintFlag = 11 Then
-			frm = gFrm部門選択
-			With frm
+			With gFrm部門選択
 				.gobjcommDB = gobjCommDB
 				.mint部門選択 = gudt項目Data(C_部門).mintFlag
 				.mstr名称 = Replace(Replace(gudt項目Data(C_部門).mstrName, "*", ""), ":", "")

@@ -123,7 +123,7 @@ Partial Public Class frmMT2540
         ' mMEISAI_Order are indexed (row, column).
         For intLoopR = 0 To mrsMEISAI.ColumnHeaders.MaxRows - 1
             For intLoopC = 0 To mrsMEISAI.ColumnHeaders.MaxColumns - 1
-                mrsMEISAI.ColumnHeaders(intLoopC, intLoopR).BackColor = mintHeaderBackColor
+                mrsMEISAI.ColumnHeaders(intLoopC, intLoopR).BackColor = mcolHeaderBackColor
             Next
         Next
         '並び替え項目設定

@@ -18,8 +18,8 @@ Namespace cntFkeyPanel
 
         Public btn1, btn2, btn3, btn4, btn5, btn6, btn7, btn8, btn9, btn10, btn11, btn12 As Button
 
-        Public Event cntFkey_Down(ByVal e As Integer)
-        Public Event cntFkey_Mouse(ByVal e As Boolean, ByVal intI As Integer)
+        Public Event cntFkey_Down(ByVal pintID As Integer)
+        Public Event cntFkey_Mouse(ByVal pblnEntry_Flg As Boolean, ByVal pintID As Integer)
 
         Private ReadOnly mbtns() As Button
         Private mintLayer As Integer = 1
