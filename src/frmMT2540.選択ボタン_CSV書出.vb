@@ -8,9 +8,9 @@ Imports frm部門選択.frm部門選択
 Imports frm季節選択.frm季節選択
 Imports frm仕入先選択.frm仕入先選択
 Imports frmメーカー選択.frmMaker選択
-Imports ActiveReports.Viewer
-Imports ActiveReports.Export
-Imports ActiveReports.Export.Pdf
+Imports DataDynamics.ActiveReports.Viewer
+Imports DataDynamics.ActiveReports.Export
+Imports DataDynamics.ActiveReports.Export.Pdf
 Imports cntFkeyPanel
 Imports cntHaedPanel
 Imports NnsTextBox

@@ -9,7 +9,7 @@ Public Class mFrmRptPrint
     Inherits Form
 
     Private mrptOut As RptMT2540_Out
-    Private mviewer As Global.ActiveReports.Viewer.Viewer
+    Private mviewer As DataDynamics.ActiveReports.Viewer.Viewer
     Private WithEvents cmdExit As Button
     Private lblMsg As System.Windows.Forms.Label
 
@@ -37,7 +37,7 @@ Public Class mFrmRptPrint
             cmdExit.Text = "閉じる"
             cmdExit.Dock = DockStyle.Bottom
             cmdExit.Height = 32
-            mviewer = New Global.ActiveReports.Viewer.Viewer
+            mviewer = New DataDynamics.ActiveReports.Viewer.Viewer
             mviewer.Name = "viewer"
             mviewer.Dock = DockStyle.Fill
             mviewer.PrinterName = Trim(gstrPrinterNm)
@@ -73,7 +73,7 @@ Public Class mFrmRptPrint
                 mrptOut.Print(Trim(gstrPrinterNm))
             ElseIf gintPrintType = 3 Then
                 'ＰＤＦ出力
-                Dim objPdf As New Global.ActiveReports.Export.Pdf.PdfExport
+                Dim objPdf As New DataDynamics.ActiveReports.Export.Pdf.PdfExport
                 objPdf.Export(mrptOut, gobjCommDB.mstrCSV_Write_File_Name)
             End If
         Catch ex As Exception

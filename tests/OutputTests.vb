@@ -91,7 +91,7 @@ Public Class OutputTests
             UI.Run(Sub()
                        Assert.Equal("1 / 1 頁", UI.Find(Of Label)(frm, "lblPage").Text)
                        ' The text laid out on the page shown: the title and the figures of a row.
-                       Dim viewer = UI.Find(Of ActiveReports.Viewer.Viewer)(frm, "viewer")
+                       Dim viewer = UI.Find(Of DataDynamics.ActiveReports.Viewer.Viewer)(frm, "viewer")
                        Dim texts = viewer.Document.Pages(viewer.CurrentPage - 1).Items.Select(Function(it) it.Text).ToList()
                        Assert.Contains("ファーストセラー", texts)
                        Assert.Contains("4900000000011", texts)

@@ -1,11 +1,11 @@
-' Stand-in for the ActiveReports PDF export (namespace ActiveReports.Export.Pdf): writes the pages of
-' a run report to a PDF file with PDFsharp, every font resolved to IPA Gothic so Japanese text is
-' embedded and can be extracted.
+' Stand-in for the ActiveReports PDF export (namespace DataDynamics.ActiveReports.Export.Pdf): writes
+' the pages of a run report to a PDF file with PDFsharp, every font resolved to IPA Gothic so
+' Japanese text is embedded and can be extracted.
 Imports PdfSharp.Drawing
 Imports PdfSharp.Fonts
 Imports PdfSharp.Pdf
 
-Namespace ActiveReports.Export.Pdf
+Namespace DataDynamics.ActiveReports.Export.Pdf
 
     Public Class PdfExport
 

@@ -1,6 +1,6 @@
-' Stand-in for the ActiveReports viewer control (namespace ActiveReports.Viewer): shows the pages of
-' a run report one at a time, pages through them and prints them.
-Namespace ActiveReports.Viewer
+' Stand-in for the ActiveReports viewer control (namespace DataDynamics.ActiveReports.Viewer): shows
+' the pages of a run report one at a time, pages through them and prints them.
+Namespace DataDynamics.ActiveReports.Viewer
 
     Public Class Viewer
         Inherits UserControl
