@@ -235,7 +235,6 @@ Public Class mFrm品番選択
     Private Sub subProc_Ｇ全選択()   'メーカー全選択
         Dim i As Integer
         Dim intMaxCnt As Integer
-        Dim intNo As Integer
 
         intMaxCnt = dgvGRUP.RowCount
         For i = 0 To intMaxCnt - 1
@@ -249,7 +248,6 @@ Public Class mFrm品番選択
     Private Sub subProc_Ｇ全解除()
         Dim i As Integer
         Dim intMaxCnt As Integer
-        Dim intNo As Integer
 
         intMaxCnt = dgvGRUP.RowCount
         For i = 0 To intMaxCnt - 1
@@ -266,7 +264,6 @@ Public Class mFrm品番選択
     Private Sub subProc_全選択()    '品番全選択
         Dim i As Integer
         Dim intMaxCnt As Integer
-        Dim intNo As Integer
 
         intMaxCnt = dgvBUMON.RowCount
         For i = 0 To intMaxCnt - 1
@@ -277,7 +274,6 @@ Public Class mFrm品番選択
     Private Sub subProc_全解除()    '品番全解除
         Dim i As Integer
         Dim intMaxCnt As Integer
-        Dim intNo As Integer
 
         intMaxCnt = dgvBUMON.RowCount
         For i = 0 To intMaxCnt - 1
@@ -289,8 +285,6 @@ Public Class mFrm品番選択
 
         Dim i As Integer
         Dim intMaxCnt As Integer
-        Dim strMake As String
-        Dim intMakerVal As Integer
 
         '部門選択の退避
         intMaxCnt = dgvBUMON.RowCount
@@ -391,9 +385,7 @@ Public Class mFrm品番選択
         Dim HinbanKeys(0) As Object
         Dim MainKeys(0) As Object
         Dim i As Integer
-        Dim ii As Integer   '追加用
         Dim intCnt As Integer
-        Dim strWork As String
 
         intCnt = mdtbHinban.Rows.Count - 1
 
@@ -453,9 +445,7 @@ Public Class mFrm品番選択
     Private Sub Sub部門削除(ByVal intGroup As Integer)         '品番削除
         Dim i As Integer
         Dim intCnt As Integer
-        Dim strWork As String
         Dim MainRow As DataRow
-        Dim blnExec As Boolean
 
         intCnt = mdtbMain.Rows.Count - 1
         ' Walks backward because Remove shifts the later rows down.
@@ -511,15 +501,9 @@ Public Class mFrm品番選択
     End Sub
 
     Private Sub Sub部門選択再表示()
-        Dim intGroup As Integer
-        Dim intBumon As Integer
         Dim i As Integer
         Dim ii As Integer
         Dim iii As Integer
-        Dim iiii As Integer
-        Dim strGroup As String
-        Dim intGRUP As Integer
-        Dim strHENPO As String
 
         Call FncグループGet_Exec()
 
@@ -622,11 +606,6 @@ Public Class mFrm品番選択
     End Function
 
     Private Function FncグループGet_Exec() As Boolean
-        Dim dtmCurDate As Date
-        Dim curBeforeCD As Decimal
-        Dim blnCreateZero As Boolean = False
-
-        curBeforeCD = 0
 
         '取得データ、初期化
         mstrSQL = ""
@@ -674,7 +653,6 @@ Public Class mFrm品番選択
             cmd選択.Visible = False
             lblSelect.Visible = False
 
-            curBeforeCD = mdtbGroup.Rows.Count
             Select Case mdtbGroup.Rows.Count
                 Case 0          'データ抽出件数ゼロの場合
                     MsgBox("対象データは見つかりませんでした")
