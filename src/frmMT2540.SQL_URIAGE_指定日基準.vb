@@ -34,16 +34,10 @@ Partial Public Class frmMT2540
         Dim strTANTOw As String
         Dim strCLASSw As String
         Dim strREPORTw As String
-        Dim strMaker2w As String
-        Dim strSiire2w As String
-        Dim lin_day_from As Integer
-        Dim lin_day_to As Integer
         Dim lin_day0_from As Integer
         Dim lin_day0_to As Integer
 
         strSQL = ""
-        lin_day_from = 0
-        lin_day_to = 0
         lin_day0_from = 0
         lin_day0_to = 0
         lin_day0_f = 0
@@ -65,12 +59,8 @@ Partial Public Class frmMT2540
         strTANTOw = ""
         strCLASSw = ""
         strREPORTw = ""
-        strMaker2w = ""
-        strSiire2w = ""
         ' Every value is copied from gudt検索条件 at this point. The zero and empty-string assignments
         ' above are always overwritten before use.
-        lin_day_from = gudt検索条件.int投入期間_F
-        lin_day_to = gudt検索条件.int投入期間_T
         lin_day0_from = gudt検索条件.intSelect_F
         lin_day0_to = gudt検索条件.intSelect_T
         lin_day0_f = gudt検索条件.intDate0_F
@@ -92,8 +82,6 @@ Partial Public Class frmMT2540
         strTANTOw = gudt検索条件.strTANTO
         strCLASSw = gudt検索条件.strCLASS
         strREPORTw = gudt検索条件.strREPORT
-        strMaker2w = gudt検索条件.strMAKER2
-        strSiire2w = gudt検索条件.strSIIRE2
 
         ' The text is built by repeated concatenation. Padding spaces and vbNewLine only affect
         ' layout, but each piece must keep at least one space or line break next to the values

@@ -49,10 +49,6 @@ Partial Public Class frmMT2540
         Dim strSYOHN As String = ""
         Dim strTANTO As String = ""
 
-        Dim strTMP1 As String = ""
-        Dim strTMP2 As String = ""
-        Dim strTMP3 As String = ""
-
         Dim strCLASS As String = ""                 '   2013/06/21    Ver.01
         Dim strREPORT As String = ""
 

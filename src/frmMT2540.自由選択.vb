@@ -199,7 +199,6 @@ Partial Public Class frmMT2540
 	Private Function fncPDFFile_Out() As Integer
 
 		'** 変数定義 **
-		Dim strFILENAME As String             ' 取得ファイルパス
 		Dim intStatus As Integer              ' 処理結果ステータス
 
 		'　ＣＳＶファイル登録
@@ -209,7 +208,6 @@ Partial Public Class frmMT2540
 		gobjCommDB.mstrCSV_Write_Filter = "PDFファイル(*.pdf)|*.PDF"
 		gobjCommDB.mstrCSV_Write_Filter_Chk = ".PDF"
 		gobjCommDB.pfcCSV_Write_Main()
-		strFILENAME = gobjCommDB.mstrCSV_Write_File_Name
 		intStatus = gobjCommDB.mintCSV_Write_Status
 
 		' Status 0, 1 and 2 each show their own message, and every other value falls back to

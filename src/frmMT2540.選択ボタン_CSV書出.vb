@@ -189,7 +189,6 @@ Partial Public Class frmMT2540
     '************************************************************************************************
     Private Sub subＣＳＶ書出処理()
 
-        Dim strFilePath As String       'CSVファイル名＋パス名
         Dim intReturn As Integer        'リターン値
 
         With gobjCommDB
@@ -214,7 +213,6 @@ Partial Public Class frmMT2540
         gobjCommDB.mstrCSV_Write_Filter_Chk = ".CSV"
         gobjCommDB.pfcCSV_Write_Main()
 
-        strFilePath = gobjCommDB.mstrCSV_Write_File_Name        'CSVファイル名＋パス名退避
         intReturn = gobjCommDB.mintCSV_Write_Status             'リターン値退避
 
         ' The status is 0 when the file is ready, 1 when the file dialog was cancelled and 2 when
@@ -383,12 +381,10 @@ Partial Public Class frmMT2540
     ''' </summary>
     Private Function fncCSV_Write_Item() As Boolean
 
-        Dim intTotal As Integer                              '列数
         Dim dr As DataRow
         Dim strBuffer As String
         Dim intCntC As Integer
 
-        intTotal = gdtbMain.Columns.Count
         intCntC = 0
 
         '2018/07/12 クライアントオープンエラー対応 -------------------------------------- START

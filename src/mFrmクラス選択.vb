@@ -117,8 +117,6 @@ Public Class mFrmクラス選択
     Private Function FncSQL_EXEC(ByVal strPROGID As String, _
                                 ByVal strSQL As String, _
                                 ByRef dtbData As DataTable) As Boolean
-        Dim aryList As New ArrayList
-        Dim intCnt_tbc As Integer = 0
         Try
             With mcmdMate
                 .CommandText = strSQL

@@ -139,7 +139,6 @@ Public Class mFrm品番選択
 #End Region
 
 #Region "キー操作処理"
-    Dim selectedRow As DataGridViewRow
     Private Sub mfrm_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         Select Case e.KeyCode
             Case Keys.F1
@@ -383,7 +382,6 @@ Public Class mFrm品番選択
         Dim HinbanRow As DataRow
         Dim MainRow As DataRow
         Dim HinbanKeys(0) As Object
-        Dim MainKeys(0) As Object
         Dim i As Integer
         Dim intCnt As Integer
 
