@@ -2,7 +2,6 @@ Partial Public Class RptMT2540_Out
 	Inherits DataDynamics.ActiveReports.ActiveReport
 
     Private mintI As Integer = 0
-    Private i As Integer = 1
     Private mintGyo As Integer
     Private mintDataMax As Integer
     Private mintDitailMax As Integer = gdtbMain.Rows.Count

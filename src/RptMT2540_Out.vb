@@ -78,7 +78,6 @@ Public Class RptMT2540_Out
         Me.lbl投入期間.Text = Replace(gudt項目Data(C_年月日).mstrName.Trim, "*", "")
         Me.txt投入期間.Text = Format(gudt検索条件.int投入期間_F, "0000/00/00") + " ～ " + Format(gudt検索条件.int投入期間_T, "0000/00/00")
 
-        i = 0
         mintPage = 0
         mintGyo = 0
         mbln1LinePrint = True

@@ -630,7 +630,7 @@ Partial Public Class frmMT2540
         Call CntFP.cntsubFP_Disp(5)
 
     End Sub
-    Private Sub HeddaControl_GotFocus_2(ByVal sender As Object, ByVal e As System.EventArgs) _
+    Private Sub HeddaControl_GotFocus_出力基準(ByVal sender As Object, ByVal e As System.EventArgs) _
                Handles rbn_指定日.GotFocus, _
                        rbn_投入日.GotFocus
         If gblnFlgGuidMsg残す = True Then
@@ -673,7 +673,7 @@ Partial Public Class frmMT2540
         End If
     End Sub
 
-    Private Sub HeddaControl_GotFocus_3(ByVal sender As Object, ByVal e As System.EventArgs) _
+    Private Sub HeddaControl_GotFocus_出力単位(ByVal sender As Object, ByVal e As System.EventArgs) _
     Handles rbn_品番.GotFocus, _
             rbn_商品コード.GotFocus
 
