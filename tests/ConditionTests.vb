@@ -1,5 +1,5 @@
 ''' <summary>
-''' Issue 4: the selection dialogs, the staff lookups and the calendar set the filters of F12. The
+''' The selection dialogs, the staff lookups and the calendar set the filters of F12. The
 ''' test data has one product in store 2 (maker 20, supplier 21, season 4, department 200, staff 2,
 ''' class 2, report 55, item number B200) and one in store 3 (30, 22, 1, 300, 5, 3, 70, D400) beside
 ''' the two of store 1 (10, 20, 3, 100, 1, 1, 10, A100).

@@ -1,4 +1,4 @@
-''' <summary>Issue 5: after an F12, F8 writes the CSV, F5 previews, F6 prints, F7 writes the PDF, F17 sets the printer.</summary>
+''' <summary>After an F12, F8 writes the CSV, F5 previews, F6 prints, F7 writes the PDF, F17 sets the printer.</summary>
 Public Class OutputTests
 
     Private Shared ReadOnly Work As String = Path.Combine(Path.GetTempPath(), "MT2540.Tests")

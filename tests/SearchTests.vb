@@ -1,5 +1,5 @@
 ''' <summary>
-''' Issue 3: F12 checks the conditions and runs the report query into gdtbMain and the grid. The
+''' F12 checks the conditions and runs the report query into gdtbMain and the grid. The
 ''' figures of store 1 are the ones its test data was worked out by hand for.
 ''' </summary>
 Public Class SearchTests

@@ -1,4 +1,4 @@
-''' <summary>Issue 2: the main screen opens against its database, F3 puts it back, F1 closes it.</summary>
+''' <summary>The main screen opens against its database, F3 puts it back, F1 closes it.</summary>
 Public Class StartTests
 
     <Fact>
